@@ -1,0 +1,111 @@
+Imports Solsys.slConnect.defs
+Imports Solsys.slTools
+Imports Solsys.slCommun
+Imports Solsys.slBase
+Imports C1.Win
+Public Class frmCatExtInfo
+
+    Dim db As New DetailDataContext(gTxMgr.cx)
+
+    Private Sub frmCatExtInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim go As Integer
+        SetIcon(My.Resources.LogoMS_16)
+        Utils.SetGridVisualStyle(fgCat)
+
+        Dim catExt As MS_Categorie
+        Try
+            Dim qCat = From cat In db.Categories Where cat.id <> 0 Order By cat.nom Select cat
+
+            ' Only the header row is kept. Category rows start at index 1.
+            fgCat.Rows.Count = 1
+            For Each c In qCat
+                Dim dl As C1.Win.C1FlexGrid.Row
+
+                go = c.id
+                dl = fgCat.Rows.Add
+
+                dl("id") = go
+                dl("nom") = c.nom
+                catExt = (From ce In db.MS_Categories Where ce.idCat = go).FirstOrDefault
+                If catExt Is Nothing Then
+                    ' A zero record is saved at once for each category that lacks one, even if the
+                    ' dialog is then cancelled, so ValidateData can rely on .First finding a row.
+                    catExt = New MS_Categorie With {.idCat = go, .poids = 0, .hauteur = 0, .largeur = 0, .longueur = 0}
+                    db.MS_Categories.InsertOnSubmit(catExt)
+                    db.SubmitChanges()
+                    dl("poids") = 0
+                    dl("largeur") = 0
+                    dl("longueur") = 0
+                    dl("hauteur") = 0
+                Else
+                    dl("poids") = catExt.poids
+                    dl("largeur") = catExt.largeur
+                    dl("longueur") = catExt.longueur
+                    dl("hauteur") = catExt.hauteur
+                End If
+            Next
+
+
+        Catch ex As Exception
+            SolsysMessage.Show("Une erreur s'est produite lors de la lecture des données:", ex.ToString, "Informations catégories")
+
+        End Try
+    End Sub
+
+
+    Private Sub ValidateData()
+        Me.Validate()
+        Dim catExt As MS_Categorie
+        For r As Integer = 1 To fgCat.Rows.Count - 1
+            If String.IsNullOrEmpty(CStr(fgCat(r, "poids"))) OrElse String.IsNullOrEmpty(CStr(fgCat(r, "largeur"))) OrElse String.IsNullOrEmpty(CStr(fgCat(r, "longueur"))) OrElse String.IsNullOrEmpty(CStr(fgCat(r, "hauteur"))) Then
+                SolsysMessage.Show("Toutes les informations de catégories doivent être entrées", "Informations catégories")
+                ' Setting None keeps the dialog open. btOK's own DialogResult would otherwise
+                ' close it after the click.
+                Me.DialogResult = Windows.Forms.DialogResult.None
+                Return
+            End If
+            catExt = (From cat In db.MS_Categories _
+                     Where cat.idCat = CInt(fgCat(r, "id"))).First
+            catExt.poids = CInt(fgCat(r, "poids"))
+            catExt.largeur = CInt(fgCat(r, "largeur"))
+            catExt.longueur = CInt(fgCat(r, "longueur"))
+            catExt.hauteur = CInt(fgCat(r, "hauteur"))
+            ' Changes are submitted row by row, so rows before an incomplete row are already saved
+            ' when the check stops the loop.
+            db.SubmitChanges()
+
+        Next
+        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+
+    Private Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOK.Click
+        ValidateData()
+    End Sub
+
+    Private Sub frmCatExtInfo_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+        If e.KeyCode = Keys.F8 Then
+            ValidateData()
+        ElseIf e.KeyCode = Keys.Escape Then
+            ' Escape during an edit discards that edit instead of closing the dialog.
+            If fgCat.Editor Is Nothing Then
+                Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Else
+                fgCat.FinishEditing(True)
+            End If
+        End If
+    End Sub
+
+
+    Private Sub fgCat_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgCat.AfterEdit
+        If Not fgCat.Selection.IsSingleCell Then
+            ' The edited value is copied into every cell of a multi-cell selection.
+            For c As Integer = fgCat.Selection.r1 To fgCat.Selection.r2
+                For i As Integer = fgCat.Selection.c1 To fgCat.Selection.c2
+                    fgCat(c, i) = fgCat(e.Row, e.Col)
+                Next
+            Next
+
+        End If
+    End Sub
+End Class
