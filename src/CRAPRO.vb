@@ -12,6 +12,7 @@ Module CRAPRO
     Dim hasError As Boolean = False
 
     Friend Sub Read()
+        hasError = False
         Dim nsDta As XNamespace = XNamespace.Get("urn:L4:Fenbero:CRAPRO")
 
         Dim nmAppro As XName = nsDta.GetName("Appro")

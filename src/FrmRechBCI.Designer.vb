@@ -91,6 +91,9 @@ Partial Class frmRechBCI
     'szDialog
     '
     Me.szDialog.GridDefinition = resources.GetString("szDialog.GridDefinition")
+    Me.szDialog.Controls.Add(Me.btPrepareCommand)
+    Me.szDialog.Controls.Add(Me.cbTransporteur)
+    Me.szDialog.Controls.Add(Me.lblTransport)
     Me.szDialog.Size = New System.Drawing.Size(626, 432)
     '
     'btClose

@@ -46,9 +46,8 @@ Friend Module STKMVT
                 Dim writerSortieDir As New StreamWriter(outFileNameSortieDir, False)
                 Dim db As New DetailDataContext(gTxMgr.cx)
                 Dim Xdoc = XDocument.Load(fn)
-                ' Each item is the Mouvement list of one StockMouvements element; the Value
-                ' reads below take the first matching element of that list.
-                Dim Entrees = From mouvement In Xdoc.Descendants(MouvementsName) Select mouvement.Elements(MouvementName)
+                ' Each item is one Mouvement element; the Value reads below take its matching child.
+                Dim Entrees = Xdoc.Descendants(MouvementName)
 
                 For Each Entree In Entrees
                     Dim Qtt = CInt(Entree.Elements(QuantiteMouvementeeName).Value)
