@@ -131,6 +131,29 @@ Public Class frmDetail
 
     End Sub
 
+    Shared Sub UpdateExtModule()
+        Dim fName As String
+        Using dlg As New OpenFileDialog
+            dlg.Title = "Mise à jour du module"
+            dlg.Filter = "Archive de mise à jour|*.zip"
+            If dlg.ShowDialog <> DialogResult.OK Then Exit Sub
+            fName = dlg.FileName
+        End Using
+
+        Dim moduleDir As String = IO.Path.GetDirectoryName(GetType(frmDetail).Assembly.Location)
+        Dim zip As New C1ZipFile
+        zip.Open(fName)
+        For Each entry As C1ZipEntry In zip.Entries
+            Dim destFile As String = IO.Path.Combine(moduleDir, entry.FileName)
+            ' A loaded assembly can be renamed but not overwritten.
+            If IO.File.Exists(destFile) Then IO.File.Delete(destFile & ".old") : IO.File.Move(destFile, destFile & ".old")
+            zip.Entries.Extract(entry.FileName, destFile)
+        Next
+        zip.Close()
+
+        SolsysMessage.Show("Le module a été mis à jour.", "Redémarrez le programme pour utiliser la nouvelle version.", "Mise à jour du module")
+    End Sub
+
     Shared Sub PrepareANAPRO()
         Using dlg As New frmRechBL
             dlg.ShowDialog()

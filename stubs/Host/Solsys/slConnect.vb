@@ -13,6 +13,7 @@ Namespace Solsys.slConnect
             m_cxString = connectionString
             m_cx = New SqlStandIn.SqlStandInConnection(connectionString)
             m_cx.Open()
+            C1.Data.C1DataSet.DefaultConnection = m_cx
             gDBConfigMgr.cxString = connectionString
         End Sub
 
