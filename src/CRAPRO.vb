@@ -125,6 +125,8 @@ Module CRAPRO
             Dim blNum As String = SubstringAfterFirst(blRef.BLRef, "/")
 
             Try
+                ' A new context for each note, so the changes of a refused note are not saved with the next one.
+                MSDB = New DetailDataContext(gTxMgr.cx) : MSDB.LoadOptions = lo
                 Dim mars As LivraisonRetour = (From bl In MSDB.LivraisonRetours Where bl.id = idBon).FirstOrDefault()
                 If mars Is Nothing Then
                     SolsysMessage.Show($"Le bon de livraison/retour N° {blNum} ({idBon}) associé est introuvable.", "Analyse CRAPRO")
