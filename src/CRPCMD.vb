@@ -1,10 +1,6 @@
 Imports extFenbero.cCtrlReceptionMgr
 
 Module CRPCMD
-    ''' <summary>
-    ''' Set by ReadCRPCMD when an order is not confirmed, then read at the end to decide archiving.
-    ''' </summary>
-    Dim hasError As Boolean = False
 
     ''' <summary>
     ''' Confirms the internal orders of articles (PrepareCMDCLI, ForceReapAuto).
@@ -21,7 +17,8 @@ Module CRPCMD
     End Sub
 
     Private Sub ReadCRPCMD(ByVal appro As Boolean)
-        hasError = False
+        ' Set when an order is not confirmed, then read at the end to decide archiving.
+        Dim hasError As Boolean = False
         Dim nsDta As XNamespace = XNamespace.Get("urn:L4:Fenbero:CRPCMD")
 
         Dim nmOP As XName = nsDta.GetName("OP")

@@ -13,6 +13,8 @@ Public Module ShellMain
         Solsys.slConnect.defs.gTxMgr.Open(settings("ConnectionString"))
         Solsys.slCommun.defs.gGlobalOptions.IdDepot = CInt(settings("IdDepot"))
         Solsys.slCommun.Utils.ExchangeDirectory = IO.Path.Combine(Application.StartupPath, settings("DataFolder"))
+        ' The host's install folder holds the Data folder the module defaults its DataDirectory to.
+        IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "Data"))
         Application.Run(New frmShell)
     End Sub
 End Module
