@@ -8,7 +8,8 @@ Namespace Solsys.slCommun
         Public Property FilterBeginOperation As String = ""
 
         Private ReadOnly dgOperations As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False,
-            .AllowUserToDeleteRows = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .RowHeadersVisible = False}
+            .AllowUserToDeleteRows = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .RowHeadersVisible = False,
+            .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.DisplayedCells}
 
         Public Sub New()
             Text = "Rapports des opérations"

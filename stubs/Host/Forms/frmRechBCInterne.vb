@@ -5,8 +5,8 @@ Namespace Solsys.slBons
         Inherits frmRechBon
 
         Protected chkAllMag As New CheckBox With {.Text = "Tous les magasins émetteurs", .Location = New Point(8, 50), .Size = New Size(168, 22)}
-        Protected chkIncludeDelivered As New CheckBox With {.Text = "Livrés", .Location = New Point(514, 4), .AutoSize = True}
-        Protected WithEvents btUpdate As New Button With {.Text = "Livrés", .Location = New Point(162, 425), .Size = New Size(85, 25)}
+        Protected chkIncludeDelivered As New CheckBox With {.Text = "Inclure les livrés", .Location = New Point(514, 4), .AutoSize = True}
+        Protected WithEvents btUpdate As New Button With {.Text = "Sél. livrés", .Location = New Point(162, 425), .Size = New Size(85, 25)}
 
         Public Sub New()
             Text = "Recherche des bons de commande internes"

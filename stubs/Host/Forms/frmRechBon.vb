@@ -19,12 +19,23 @@ Namespace Solsys.slBons
         Protected lblSolde As New SoldeLabel With {.Location = New Point(2, 2), .Size = New Size(470, 22)}
         Protected WithEvents btDelete As New Button With {.Text = "Supprimer", .Location = New Point(4, 425), .Size = New Size(85, 25)}
 
+        Private ReadOnly baseControls As New List(Of Control)
+
         Public Sub New()
             elemSel.Location = New Point(8, 20)
             gbFilter.Controls.Add(elemSel)
             pnlSolde.Controls.Add(lblSolde)
             gbResult.Controls.Add(pnlSolde)
             szDialog.Controls.AddRange({gbFilter, btDelete})
+            baseControls.AddRange(szDialog.Controls.Cast(Of Control))
+        End Sub
+
+        ''' <summary>Where a derived dialog puts its own controls over the base's, its own are the ones seen.</summary>
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            For Each c In baseControls
+                c.SendToBack()
+            Next
+            MyBase.OnLoad(e)
         End Sub
 
         ''' <summary>Whether the Boolean column col is ticked on any result row.</summary>

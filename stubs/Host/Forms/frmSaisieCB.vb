@@ -26,13 +26,17 @@ Namespace Solsys.slBons
         Public ReadOnly Property QteBon As Integer
         Public ReadOnly Property TotalBon As Double
 
+        ''' <summary>LivraisonRetour.type of the notes written here (after TypeBonLivraison's 1 delivery and 2 return).</summary>
+        Private Const NoteCreation As Byte = 3, NoteCasse As Byte = 4
+
         Private typeBon As Solsys.slBase.TypeBon
         Private ReadOnly lines As New DataTable
         Private ReadOnly lblInfo As New Label With {.Dock = DockStyle.Top, .Height = 24, .TextAlign = ContentAlignment.MiddleLeft}
         Private ReadOnly tbCode As New TextBox With {.Location = New Point(50, 30), .Width = 140}
         Private ReadOnly nudQte As New NumericUpDown With {.Location = New Point(235, 30), .Width = 60, .Minimum = 1, .Maximum = 100000}
         Private ReadOnly dgLignes As New DataGridView With {.Location = New Point(4, 60), .Size = New Size(592, 300), .ReadOnly = True,
-            .AllowUserToAddRows = False, .RowHeadersVisible = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect}
+            .AllowUserToAddRows = False, .RowHeadersVisible = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect,
+            .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
         Private ReadOnly lblTotal As New Label With {.Location = New Point(4, 372), .AutoSize = True}
         Private ReadOnly lblErreur As New Label With {.Location = New Point(4, 392), .Size = New Size(420, 30), .ForeColor = Color.Red}
 
@@ -178,7 +182,7 @@ Namespace Solsys.slBons
                                                   IdMag, IdDest, Now, Motif, RetroPercent(0))
                 Else
                     Solsys.slBase.FormsDb.Execute("INSERT INTO LivraisonRetour (type, idMag, idFourn, dateLivr, pointe, obs, tempo) VALUES (@p0, @p1, @p2, @p3, 1, @p4, 0)",
-                                                  CByte(typeBon), IdMag, IdDest, Now, Motif)
+                                                  If(typeBon = Solsys.slBase.TypeBon.Casse, NoteCasse, NoteCreation), IdMag, IdDest, Now, Motif)
                 End If
                 _IdBon = CInt(Solsys.slBase.FormsDb.Execute("SELECT LAST_INSERT_ID()"))
                 _NumBon = CStr(_IdBon)

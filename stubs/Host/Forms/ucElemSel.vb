@@ -16,20 +16,24 @@ Namespace Solsys.slCommun
         ''' <summary>Id of the chosen store; at first gMagSelector.MonoSelection, else the first store.</summary>
         Public Property MonoSelectionId As Integer
             Get
-                If ids Is Nothing Then MonoSelectionId = gMagSelector.MonoSelection
+                If ids Is Nothing Then SelectId(gMagSelector.MonoSelection)
                 Return If(cbElem.SelectedIndex < 0, 0, ids(cbElem.SelectedIndex))
             End Get
             Set(ByVal value As Integer)
-                If ids Is Nothing Then
-                    ids = New List(Of Integer)
-                    Dim stores = gMagSelector.ElemList
-                    For i = 0 To stores.Count - 1
-                        ids.Add(CInt(stores(i)("id")))
-                        cbElem.Items.Add(stores(i)("raison_sociale"))
-                    Next
-                End If
-                cbElem.SelectedIndex = If(ids.Contains(value), ids.IndexOf(value), Math.Min(0, ids.Count - 1))
+                SelectId(value)
             End Set
         End Property
+
+        Private Sub SelectId(ByVal value As Integer)
+            If ids Is Nothing Then
+                ids = New List(Of Integer)
+                Dim stores = gMagSelector.ElemList
+                For i = 0 To stores.Count - 1
+                    ids.Add(CInt(stores(i)("id")))
+                    cbElem.Items.Add(stores(i)("raison_sociale"))
+                Next
+            End If
+            cbElem.SelectedIndex = If(ids.Contains(value), ids.IndexOf(value), Math.Min(0, ids.Count - 1))
+        End Sub
     End Class
 End Namespace
