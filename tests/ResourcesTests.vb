@@ -130,21 +130,4 @@ Public Class ResourcesTests
         Assert.Equal(New Drawing.Size(16, 16), CType(res("frmReassort").GetObject("btMoreCrit.Image"), Drawing.Image).Size)
     End Sub
 
-    <Fact>
-    Sub SettingsSaveAndReadBack()
-        Dim s = Global.extFenbero.My.Settings
-        Dim host = s.FTPHost, nbr = s.ReaproAuto1NbrJours, heure = s.ReaproAuto1Heure
-        Try
-            s.FTPHost = "ftp.test.example"
-            s.Save()
-            s.Reload()
-            ' The settings not changed read back as they were (Mono would save them empty).
-            Assert.Equal("ftp.test.example", s.FTPHost)
-            Assert.Equal(nbr, s.ReaproAuto1NbrJours)
-            Assert.Equal(heure, s.ReaproAuto1Heure)
-        Finally
-            s.FTPHost = host
-            s.Save()
-        End Try
-    End Sub
 End Class

@@ -65,10 +65,12 @@ Namespace Solsys.slTools
             Dim result As New FTPdirectory
             Using response = Request(directory, WebRequestMethods.Ftp.ListDirectoryDetails).GetResponse(),
                   reader As New IO.StreamReader(response.GetResponseStream())
-                Do While reader.Peek() >= 0
+                Dim line As String = reader.ReadLine()
+                Do While line IsNot Nothing
                     ' "-rw-r--r-- 1 owner group 1234 Dec 16 02:20 name": the name is the 9th field.
-                    Dim fields = reader.ReadLine().Split(New Char() {" "c}, 9, StringSplitOptions.RemoveEmptyEntries)
+                    Dim fields = line.Split(New Char() {" "c}, 9, StringSplitOptions.RemoveEmptyEntries)
                     If fields.Length = 9 Then result.Add(New FTPfileInfo With {.Filename = fields(8).TrimStart(), .IsDirectory = fields(0).StartsWith("d")})
+                    line = reader.ReadLine()
                 Loop
             End Using
             Return result
