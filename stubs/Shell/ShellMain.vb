@@ -28,7 +28,7 @@ Public Class frmShell
 
     Public Sub New()
         Text = "Back-office (hôte de démonstration)"
-        Size = New Size(1000, 420)
+        Size = New Size(1000, 700)
         Controls.Add(tabs)
         Try
             frmDetail = Assembly.LoadFrom(IO.Path.Combine(Application.StartupPath, "extFenbero.dll")).GetType("extFenbero.frmDetail")
@@ -56,8 +56,8 @@ Public Class frmShell
         End If
         Dim groups = CType(tabs.TabPages(dest.tab).Controls(0), FlowLayoutPanel)
         If Not groups.Controls.ContainsKey(dest.group) Then
-            Dim box As New GroupBox With {.Text = dest.group, .Name = dest.group, .AutoSize = True}
-            box.Controls.Add(New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoSize = True, .Location = New Point(3, 16)})
+            Dim box As New GroupBox With {.Text = dest.group, .Name = dest.group, .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink}
+            box.Controls.Add(New FlowLayoutPanel With {.WrapContents = False, .AutoSize = True, .Location = New Point(6, 18)})
             groups.Controls.Add(box)
         End If
         Dim buttons = CType(groups.Controls(dest.group).Controls(0), FlowLayoutPanel)

@@ -76,10 +76,11 @@ INSERT INTO StockMag (idArt, idMag, quantite, prixAchatMoy, prixVente, PVSolde, 
 INSERT INTO Critere (id, nom) VALUES (1, 'Coton'), (2, 'Été'), (3, 'Cuir');
 INSERT INTO mod_crit (idMod, idCrit) VALUES (1, 1), (1, 2), (2, 1), (3, 3);
 
--- Supplier delivery to the depot (type 1) and a return to the supplier (type 2), already in stock.
+-- Supplier delivery to the depot (type 1) and a return to the supplier (type 2), in stock and not yet
+-- announced to the warehouse (pointe 0).
 INSERT INTO LivraisonRetour (id, type, idMag, idFourn, numero, dateLivr, pointe, obs, tempo) VALUES
-  (1, 1, 1, 5, 'BL0001', NOW() - INTERVAL 2 DAY, 1, 'Livraison fournisseur', 0),
-  (2, 2, 1, 5, 'BR0001', NOW() - INTERVAL 1 DAY, 1, 'Retour fournisseur', 0);
+  (1, 1, 1, 5, 'BL0001', NOW() - INTERVAL 2 DAY, 0, 'Livraison fournisseur', 0),
+  (2, 2, 1, 5, 'BR0001', NOW() - INTERVAL 1 DAY, 0, 'Retour fournisseur', 0);
 
 INSERT INTO LigneLivr (idLivr, idArt, quantite, prixAchat, prixVente, prixAchatExpediteur) VALUES
   (1, 1, 12, 12.50, 29.90, NULL), (1, 2, 24, 12.50, 29.90, NULL), (1, 3, 12, 12.50, 29.90, NULL),
