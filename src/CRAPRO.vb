@@ -232,14 +232,14 @@ Module CRAPRO
                             ' delivery or -6 for a return.
                             totalQtt += (qttRecus - qtt) * qttArt
                             totalMtt += (qttRecus - qtt) * qttArt * lgr.prixAchat
-                            ' The line, its purchase stat and its stock are set from the received
-                            ' count, not decremented.
-                            lgr.quantite = qtt * qttArt
+                            ' The line, its purchase stat and its stock drop by the shortfall, so
+                            ' units of the article outside this code are kept.
+                            lgr.quantite -= (qttRecus - qtt) * qttArt
 
                             ' Only the first purchase stat of the line is updated.
                             Dim stat = (From s In lgr.StatAchats).FirstOrDefault()
                             If stat IsNot Nothing Then
-                                stat.quantite = qtt * qttArt
+                                stat.quantite -= (qttRecus - qtt) * qttArt
                             Else
                                 logMessage.AddLineFormat("  - Article {0}: la stat achat associée est introuvable.", lgr.idArt)
                             End If

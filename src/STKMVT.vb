@@ -145,7 +145,7 @@ Friend Module STKMVT
                 End If
 
             Catch ex As Exception
-                SolsysMessage.Show("Erreur d'écriture du fichier. Vérifiez que le fichier n'est pas ouvert dans une autre application.", ex.Message, "Analyse STKETA", SolsysMessageBoxButtons.OK, MessageBoxIcon.Error)
+                SolsysMessage.Show("Erreur d'écriture du fichier. Vérifiez que le fichier n'est pas ouvert dans une autre application.", ex.Message, "Analyse STKMVT", SolsysMessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End Using
         ' Also runs after a caught error.

@@ -58,7 +58,11 @@ Public Class frmLivrColis
                     Return Windows.Forms.DialogResult.Abort
                 End If
                 Dim oldLigns = From ligne In db.MS_LigneLivrs Where ligne.idLivr = idBL Select ligne
-                For Each ligne In oldLigns
+                For Each ligne In oldLigns.ToList()
+                    ' The parcels announced by the deleted line leave the parcel's stock again.
+                    Dim idArtCol As Long = ligne.idArtCol
+                    Dim oldCol As MS_Colis = db.MS_Colis.FirstOrDefault(Function(c) c.id = idArtCol)
+                    If oldCol IsNot Nothing Then oldCol.quantite -= ligne.quantite
                     db.MS_LigneLivrs.DeleteOnSubmit(ligne)
                 Next
                 db.SubmitChanges()

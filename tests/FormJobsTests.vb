@@ -258,7 +258,8 @@ Public Class FormJobsTests
         End Sub)
         Run(open)
         Assert.Equal(Sorted($"{colis}:2", "97501:6", "97502:6"), Pairs("MS_LigneLivr", "idArtCol", "quantite", "idLivr = 9752"))
-        Assert.Equal("1/6", Exec("SELECT CONCAT(COUNT(*), '/', SUM(quantite)) FROM MS_Colis WHERE idMod = 9750"))
+        ' The 4 parcels announced first left the parcel's stock with their erased line.
+        Assert.Equal("1/2", Exec("SELECT CONCAT(COUNT(*), '/', SUM(quantite)) FROM MS_Colis WHERE idMod = 9750"))
     End Sub
 
     ''' <summary>Depot stock of 97511-97513 and parcel 97520 (2 × 97512, 1 × 97513) with its stock.</summary>

@@ -112,9 +112,9 @@ Public Class RulesTests
 
     <Fact>
     Sub CRAPROShortParcelDeliveryAndExcessReturn()
-        ' Delivery 9570: 10 parcels 95070 of 3 × article 95071 (PA 5) expected, 8 received.
-        ' Return 9571: 4 × article 95072 (PA 7) expected, 5 received.
-        Notes(9570, (9570, 1, 95071, 30, 5), (9571, 2, 95072, 4, 7))
+        ' Delivery 9570: 10 parcels 95070 of 3 × article 95071 (PA 5) and 2 loose units expected,
+        ' 8 parcels received. Return 9571: 4 × article 95072 (PA 7) expected, 5 received.
+        Notes(9570, (9570, 1, 95071, 32, 5), (9571, 2, 95072, 4, 7))
         Exec("DELETE FROM MS_ColisDetail WHERE idColis = 95070; DELETE FROM MS_Colis WHERE id = 95070;
             INSERT INTO MS_Colis (id, idMod, idCoul, quantite, qttImmo) VALUES (95070, 0, 0, 20, 0);
             INSERT INTO MS_ColisDetail (idColis, idArt, qtt) VALUES (95070, 95071, 3);
@@ -124,11 +124,11 @@ Public Class RulesTests
 
         CRAPRO.Read()
 
-        Assert.Equal(24, CInt(Exec("SELECT quantite FROM LigneLivr WHERE idLivr = 9570")))
-        Assert.Equal(24, CInt(Exec("SELECT quantite FROM StatAchat WHERE idArt = 95071")))
+        Assert.Equal(26, CInt(Exec("SELECT quantite FROM LigneLivr WHERE idLivr = 9570")))
+        Assert.Equal(26, CInt(Exec("SELECT quantite FROM StatAchat WHERE idArt = 95071")))
         Assert.Equal(8, CInt(Exec("SELECT quantite FROM MS_LigneLivr WHERE idLivr = 9570")))
         Assert.Equal(18, CInt(Exec("SELECT quantite FROM MS_Colis WHERE id = 95070")))
-        Assert.Equal(24, CInt(Exec("SELECT quantite FROM StockMag WHERE idArt = 95071 AND idMag = 9570")))
+        Assert.Equal(26, CInt(Exec("SELECT quantite FROM StockMag WHERE idArt = 95071 AND idMag = 9570")))
         Assert.Equal("-30/-6", Exec("SELECT CONCAT(montant, '/', quantite) FROM Operations WHERE idBon = 9570 AND texte LIKE 'L4 (CRAPRO)%'"))
 
         Assert.Equal(5, CInt(Exec("SELECT quantite FROM LigneLivr WHERE idLivr = 9571")))

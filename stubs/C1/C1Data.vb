@@ -50,7 +50,13 @@ Namespace C1.Data
             For Each v In views
                 Dim sql = v.Value
                 Dim conds = e.Filter.Where(Function(f) String.Equals(f.TableViewName, v.Key, StringComparison.OrdinalIgnoreCase)).Select(Function(f) "(" & f.Condition & ")").ToList
-                If conds.Count > 0 Then sql = "SELECT * FROM (" & sql & ") fv WHERE " & String.Join(" AND ", conds)
+                If conds.Count > 0 Then
+                    ' MariaDB ignores an ORDER BY inside a derived table: the view's order (on its
+                    ' output columns) goes after the filter.
+                    Dim i = sql.LastIndexOf(" ORDER BY ", StringComparison.OrdinalIgnoreCase)
+                    Dim order = If(i >= 0, sql.Substring(i), "")
+                    sql = "SELECT * FROM (" & If(i >= 0, sql.Substring(0, i), sql) & ") fv WHERE " & String.Join(" AND ", conds) & order
+                End If
                 Dim table As New DataTable(v.Key) With {.Locale = Locale, .CaseSensitive = CaseSensitive}
                 Using cmd = DefaultConnection.CreateCommand()
                     cmd.CommandText = sql

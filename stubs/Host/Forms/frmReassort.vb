@@ -41,7 +41,7 @@ Namespace Syvoza.Detail
                 "LEFT JOIN StockMag s ON s.idArt = a.id AND s.idMag = ca.idMag LEFT JOIN StockMag sd ON sd.idArt = a.id AND sd.idMag = @idDepot " &
                 "WHERE ca.idMag = @idMag AND tk.heure >= @debut AND tk.heure < @fin " &
                 "GROUP BY a.id, cat.nom, f.raison_sociale, m.nom, co.nom, t.nom, s.prixVente, s.quantite, s.prixAchatMoy, a.dernierPA, sd.quantite, a.idMod " &
-                "ORDER BY cat.nom, m.nom, a.id"
+                "ORDER BY categorie, modele, idArt"
         End Sub
 
         ''' <summary>
