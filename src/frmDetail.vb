@@ -145,6 +145,9 @@ Public Class frmDetail
         zip.Open(fName)
         For Each entry As C1ZipEntry In zip.Entries
             Dim destFile As String = IO.Path.Combine(moduleDir, entry.FileName)
+            ' The archive's folders are created, and their files extracted into them.
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(destFile))
+            If entry.FileName.EndsWith("/") Then Continue For
             ' A loaded assembly can be renamed but not overwritten.
             If IO.File.Exists(destFile) Then IO.File.Delete(destFile & ".old") : IO.File.Move(destFile, destFile & ".old")
             zip.Entries.Extract(entry.FileName, destFile)

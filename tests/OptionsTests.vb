@@ -68,17 +68,18 @@ Public Class OptionsTests
     Sub UpdateUnpacksIntoModuleFolder()
         Dim zipFile = IO.Path.Combine(IO.Path.GetTempPath(), "update-" & Guid.NewGuid.ToString("N") & ".zip")
         Using archive = IO.Compression.ZipFile.Open(zipFile, IO.Compression.ZipArchiveMode.Create)
-            Using w As New IO.StreamWriter(archive.CreateEntry("update-test.txt").Open())
+            archive.CreateEntry("update-test/")
+            Using w As New IO.StreamWriter(archive.CreateEntry("update-test/note.txt").Open())
                 w.Write("v2")
             End Using
         End Using
-        Dim dest = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(frmDetail).Assembly.Location), "update-test.txt")
+        Dim dest = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(frmDetail).Assembly.Location), "update-test")
 
         AnswerFileDialog(zipFile)
         frmDetail.UpdateExtModule()
 
-        Assert.Equal("v2", IO.File.ReadAllText(dest))
-        IO.File.Delete(dest)
+        Assert.Equal("v2", IO.File.ReadAllText(IO.Path.Combine(dest, "note.txt")))
+        IO.Directory.Delete(dest, True)
     End Sub
 End Class
 
