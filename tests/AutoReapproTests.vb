@@ -8,16 +8,14 @@ Public Class AutoReapproTests
     Private Shared ReadOnly Settings As extFenbero.My.MySettings = extFenbero.My.MySettings.Default
 
     Public Sub New()
-        StartHost()
-        TestAnswers.Silent = True
-        TestAnswers.Answers.Clear()
+        StartTest()
         gGlobalOptions.IdDepot = 9701
         Settings.FTPHost = "127.0.0.1:2121"
         Settings.FTPUser = "fenbero"
         Settings.FTPPassword = "fenbero"
         ' Stores 9702 and 9703 are automatic (no other store is), 9704 is not; the depot is short of
         ' 97001; 97003 is excluded for 9702; the 10-day-old ticket is outside the 3 days.
-        CRPCMDTests.Exec("UPDATE MS_Mag SET CommandeAuto = 0; DELETE FROM MS_Mag WHERE idMag BETWEEN 9702 AND 9704;
+        Exec("UPDATE MS_Mag SET CommandeAuto = 0; DELETE FROM MS_Mag WHERE idMag BETWEEN 9702 AND 9704;
             DELETE FROM FournMag WHERE id BETWEEN 9701 AND 9704; DELETE FROM Caisse WHERE id BETWEEN 9702 AND 9704;
             DELETE FROM TicketLigne WHERE idTicket BETWEEN 97021 AND 97041; DELETE FROM Ticket WHERE id BETWEEN 97021 AND 97041;
             DELETE FROM Article WHERE id BETWEEN 97001 AND 97003; DELETE FROM StockMag WHERE idArt BETWEEN 97001 AND 97003;
@@ -52,7 +50,7 @@ Public Class AutoReapproTests
 
     ''' <summary>Articles and quantities ordered from the depot for a store, e.g. "97001:2 97002:1".</summary>
     Private Shared Function Ordered(ByVal idMag As Integer) As String
-        Dim r = CRPCMDTests.Exec("SELECT GROUP_CONCAT(l.idArt, ':', l.quantiteCom ORDER BY l.idArt SEPARATOR ' ') FROM Commande c
+        Dim r = Exec("SELECT GROUP_CONCAT(l.idArt, ':', l.quantiteCom ORDER BY l.idArt SEPARATOR ' ') FROM Commande c
             JOIN LigneCom l ON l.idCom = c.id WHERE c.idMag = 9701 AND c.idFourn = @p0 AND c.tempo = 0", idMag)
         Return If(IsDBNull(r), Nothing, CStr(r))
     End Function
@@ -68,12 +66,12 @@ Public Class AutoReapproTests
         Assert.Equal("97001:2 97002:1", Ordered(9703))
         Assert.Null(Ordered(9704))
         ' The copies sent for the short article reserve the 3 units of the depot for the orders.
-        Assert.Equal(3, CInt(CRPCMDTests.Exec("SELECT SUM(quantite) FROM MS_StockCom WHERE idMag = 9701 AND idArt = 97001")))
-        Assert.Equal(2, CInt(CRPCMDTests.Exec("SELECT COUNT(*) FROM Commande WHERE idMag = 9701")))
+        Assert.Equal(3, CInt(Exec("SELECT SUM(quantite) FROM MS_StockCom WHERE idMag = 9701 AND idArt = 97001")))
+        Assert.Equal(2, CInt(Exec("SELECT COUNT(*) FROM Commande WHERE idMag = 9701")))
         Dim zip = IO.Directory.GetFiles(Utils.DirectoryIn, "CMDCLI_*.xml.zip").Except(before).Single()
         Assert.Contains("Fichier déposé sur le site FTP avec succès", IO.File.ReadAllText(zip & ".log"))
         Assert.True(IO.File.Exists("/tmp/fenbero-ftp/IN/" & IO.Path.GetFileName(zip)))
-        Assert.Equal(1, CInt(CRPCMDTests.Exec("SELECT COUNT(*) FROM Operations WHERE texte LIKE CONCAT('L4 (CMDCLI): Génération ', @p0, '%')", IO.Path.GetFileName(zip))))
+        Assert.Equal(1, CInt(Exec("SELECT COUNT(*) FROM Operations WHERE texte LIKE CONCAT('L4 (CMDCLI): Génération ', @p0, '%')", IO.Path.GetFileName(zip))))
     End Sub
 
     <Fact>
@@ -82,7 +80,7 @@ Public Class AutoReapproTests
 
         frmDetail.ForceReapAuto()
 
-        Assert.Equal(0, CInt(CRPCMDTests.Exec("SELECT COUNT(*) FROM Commande WHERE idMag = 9701")))
+        Assert.Equal(0, CInt(Exec("SELECT COUNT(*) FROM Commande WHERE idMag = 9701")))
     End Sub
 
     <Fact>
@@ -99,7 +97,7 @@ Public Class AutoReapproTests
         End Try
 
         Assert.Equal("97001:2 97002:1", Ordered(9702))
-        Assert.Equal(2, CInt(CRPCMDTests.Exec("SELECT COUNT(*) FROM Commande WHERE idMag = 9701")))
+        Assert.Equal(2, CInt(Exec("SELECT COUNT(*) FROM Commande WHERE idMag = 9701")))
     End Sub
 
 End Class

@@ -6,9 +6,7 @@ Imports Solsys.slCommun
 Public Class CRPCMDTests
 
     Public Sub New()
-        StartHost()
-        TestAnswers.Silent = True
-        TestAnswers.Answers.Clear()
+        StartTest()
         gGlobalOptions.IdDepot = 9601
         Exec("DELETE FROM FournMag WHERE id IN (9601, 9602); DELETE FROM Article WHERE id BETWEEN 96001 AND 96004;
             DELETE FROM StockMag WHERE idArt BETWEEN 96001 AND 96004; DELETE FROM StatAchat WHERE idArt BETWEEN 96001 AND 96004;
@@ -34,19 +32,6 @@ Public Class CRPCMDTests
         End Using
     End Sub
 
-    ''' <summary>Runs sql on the host connection, args given as @p0, @p1...; returns the first value.</summary>
-    Friend Shared Function Exec(ByVal sql As String, ByVal ParamArray args As Object()) As Object
-        Using cmd = Solsys.slConnect.defs.gTxMgr.cx.CreateCommand()
-            cmd.CommandText = sql
-            For i = 0 To args.Length - 1
-                Dim p = cmd.CreateParameter()
-                p.ParameterName = "@p" & i
-                p.Value = args(i)
-                cmd.Parameters.Add(p)
-            Next
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
 
     ''' <summary>A CRPCMD report (zipped in the exchange folder OUT) of one line per code shipped.</summary>
     Private Shared Function ReceivedCRPCMD(ByVal name As String, ByVal ParamArray ops As String()) As String

@@ -25,12 +25,6 @@ Public Class DatabaseTests
             INSERT INTO StockMag (idArt, idMag, quantite, prixAchatMoy, prixVente, PVSolde, alarm1, alarm2, alarm3) VALUES (93001, 9301, 10, 5, 10, 10, 0, 0, 0)")
     End Sub
 
-    Private Shared Function Exec(ByVal sql As String) As Object
-        Using cmd = gTxMgr.cx.CreateCommand()
-            cmd.CommandText = sql
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
 
     <Fact>
     Sub ReadsWithJoinLoadWithAndAssociations()

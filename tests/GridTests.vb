@@ -45,31 +45,7 @@ Public Class GridTests
         Exec("DELETE FROM FournMag WHERE id IN (@p0, @p1, @p2)", Depot, S1, S2)
     End Sub
 
-    Private Shared Sub Exec(sql As String, ParamArray values() As Object)
-        Using cmd = Solsys.slConnect.defs.gTxMgr.cx.CreateCommand()
-            cmd.CommandText = sql
-            For i = 0 To values.Length - 1
-                Dim p = cmd.CreateParameter()
-                p.ParameterName = "@p" & i
-                p.Value = values(i)
-                cmd.Parameters.Add(p)
-            Next
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
 
-    Private Shared Function Scalar(sql As String, ParamArray values() As Object) As Object
-        Using cmd = Solsys.slConnect.defs.gTxMgr.cx.CreateCommand()
-            cmd.CommandText = sql
-            For i = 0 To values.Length - 1
-                Dim p = cmd.CreateParameter()
-                p.ParameterName = "@p" & i
-                p.Value = values(i)
-                cmd.Parameters.Add(p)
-            Next
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
 
     ''' <summary>Opens frmCheckBCI on the two orders, as PrepareCMDCLI does, and returns its grid.</summary>
     Private Function OpenCheckBCI() As C1.Win.C1FlexGrid.C1FlexGrid
@@ -162,9 +138,9 @@ Public Class GridTests
         ' Ticking store 2 writes the exclusion at once (ValidateEdit), then the cell is checked.
         g.ToggleCheck(r, c2)
         Assert.True(CBool(g(r, c2)))
-        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM MS_ArtSansReassort WHERE idArt = @p0 AND idMag = @p1", ArtA, S2)))
+        Assert.Equal(1, CInt(Exec("SELECT COUNT(*) FROM MS_ArtSansReassort WHERE idArt = @p0 AND idMag = @p1", ArtA, S2)))
         g.ToggleCheck(r, c1)
         Assert.False(CBool(g(r, c1)))
-        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM MS_ArtSansReassort WHERE idArt = @p0 AND idMag = @p1", ArtA, S1)))
+        Assert.Equal(0, CInt(Exec("SELECT COUNT(*) FROM MS_ArtSansReassort WHERE idArt = @p0 AND idMag = @p1", ArtA, S1)))
     End Sub
 End Class

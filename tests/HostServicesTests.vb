@@ -7,17 +7,9 @@ Public Class HostServicesTests
     Private Shared ReadOnly Settings As extFenbero.My.MySettings = extFenbero.My.MySettings.Default
 
     Public Sub New()
-        StartHost()
-        TestAnswers.Silent = True
-        TestAnswers.Answers.Clear()
+        StartTest()
     End Sub
 
-    Private Shared Function Exec(ByVal sql As String) As Object
-        Using cmd = Solsys.slConnect.defs.gTxMgr.cx.CreateCommand()
-            cmd.CommandText = sql
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
 
     ''' <summary>A CRAPRO message as the warehouse sends it (zipped) into the exchange folder OUT.</summary>
     Private Shared Function ReceivedCRAPRO(ByVal name As String, ByVal ref As String, ByVal code As Long, ByVal qty As Integer) As String

@@ -9,12 +9,6 @@ Imports extFenbero
 Friend Module MessageTestData
     Friend ReadOnly Settings As extFenbero.My.MySettings = extFenbero.My.MySettings.Default
 
-    Friend Function Exec(ByVal sql As String) As Object
-        Using cmd = Solsys.slConnect.defs.gTxMgr.cx.CreateCommand()
-            cmd.CommandText = sql
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
 
     ''' <summary>A message as the warehouse sends it: zipped into the exchange folder OUT; returns the zip.</summary>
     Friend Function Received(ByVal name As String, ByVal message As XElement) As String
@@ -35,11 +29,6 @@ Friend Module MessageTestData
         Settings.FTPPassword = "fenbero"
     End Sub
 
-    Friend Sub StartTest()
-        StartHost()
-        TestAnswers.Silent = True
-        TestAnswers.Answers.Clear()
-    End Sub
 End Module
 
 Public Class MessageJobsTests

@@ -6,17 +6,9 @@ Public Class OptionsTests
     Private Shared ReadOnly Settings As extFenbero.My.MySettings = extFenbero.My.MySettings.Default
 
     Public Sub New()
-        StartHost()
-        TestAnswers.Silent = True
-        TestAnswers.Answers.Clear()
+        StartTest()
     End Sub
 
-    Private Shared Sub Exec(ByVal sql As String)
-        Using cmd = Solsys.slConnect.defs.gTxMgr.cx.CreateCommand()
-            cmd.CommandText = sql
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
 
     Private Shared Function TimerRuns() As Boolean
         Dim field = GetType(frmDetail).GetField("reappTimer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)

@@ -30,12 +30,6 @@ Public Class ResourcesTests
             INSERT INTO LigneLivr (idLivr, idArt, quantite, prixAchat, prixVente) VALUES (9402, 94001, 1, 5, 10)")
     End Sub
 
-    Private Shared Sub Exec(ByVal sql As String)
-        Using cmd = Solsys.slConnect.defs.gTxMgr.cx.CreateCommand()
-            cmd.CommandText = sql
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
 
     ''' <summary>What cXMLGen does with a template: format it, run it, take the concatenated rows.</summary>
     Private Shared Function Gen(ByVal template As String, ByVal wrapper As String, ParamArray args() As Object) As XElement

@@ -18,4 +18,25 @@ Public Module TestSupport
         Solsys.slCommun.Utils.ExchangeDirectory = root
         started = True
     End Sub
+
+    ''' <summary>Each test's start: the host, and the dialogs answered from TestAnswers.</summary>
+    Public Sub StartTest()
+        StartHost()
+        Solsys.slTools.TestAnswers.Silent = True
+        Solsys.slTools.TestAnswers.Answers.Clear()
+    End Sub
+
+    ''' <summary>Runs sql on the host connection, args given as @p0, @p1...; returns the first value.</summary>
+    Public Function Exec(ByVal sql As String, ByVal ParamArray args As Object()) As Object
+        Using cmd = Solsys.slConnect.defs.gTxMgr.cx.CreateCommand()
+            cmd.CommandText = sql
+            For i = 0 To args.Length - 1
+                Dim p = cmd.CreateParameter()
+                p.ParameterName = "@p" & i
+                p.Value = args(i)
+                cmd.Parameters.Add(p)
+            Next
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
 End Module

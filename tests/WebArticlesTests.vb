@@ -6,15 +6,10 @@ Public Class WebArticlesTests
 
     <Fact>
     Sub CSVListsEveryCodeOfEnteredModelsAndColours()
-        StartHost()
-        TestAnswers.Silent = True
-        TestAnswers.Answers.Clear()
-        Using cmd = Solsys.slConnect.defs.gTxMgr.cx.CreateCommand()
-            cmd.CommandText = "DELETE FROM Article WHERE id BETWEEN 93001 AND 93999;
-                INSERT INTO Article (id, idMod, idCoul, idTail, dernierPA) VALUES
-                (93001, 9301, 1, 1, 5), (93002, 9301, 1, 2, 5), (93003, 9301, 2, 1, 5), (93004, 9302, 1, 1, 5), (93005, 9302, 1, 2, 5)"
-            cmd.ExecuteNonQuery()
-        End Using
+        StartTest()
+        Exec("DELETE FROM Article WHERE id BETWEEN 93001 AND 93999;
+            INSERT INTO Article (id, idMod, idCoul, idTail, dernierPA) VALUES
+            (93001, 9301, 1, 1, 5), (93002, 9301, 1, 2, 5), (93003, 9301, 2, 1, 5), (93004, 9302, 1, 1, 5), (93005, 9302, 1, 2, 5)")
         Dim csv = IO.Path.Combine(IO.Path.GetTempPath(), "webart-" & Guid.NewGuid.ToString("N") & ".csv")
 
         OnNextForm("frmWebArticles", Sub(f)
