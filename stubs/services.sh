@@ -12,9 +12,9 @@ if [ ${#need[@]} -gt 0 ]; then
   apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
 fi
 
-# Xvfb on display :99
-export DISPLAY=:99
-if ! xdpyinfo -display :99 >/dev/null 2>&1 && ! pgrep -f "Xvfb :99" >/dev/null; then
+# Xvfb on display :99 when there is no display
+export DISPLAY=${DISPLAY:-:99}
+if [ "$DISPLAY" = ":99" ] && ! pgrep -f "Xvfb :99" >/dev/null; then
   (Xvfb :99 -screen 0 1280x1024x24 -nolisten tcp >/dev/null 2>&1 &)
   sleep 2
 fi
