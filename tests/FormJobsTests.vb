@@ -178,6 +178,9 @@ Public Class FormJobsTests
             Assert.Equal("0/0/0/0", Exec(sizes))
             Dim r = RowOf(g, 0, 9751)
             Edit(g, r, g.Cols("poids").Index, "250")
+            ' A letter in a number cell is not taken: the cell keeps its number.
+            Edit(g, r, g.Cols("poids").Index, "abc")
+            Assert.Equal(250, g(r, "poids"))
             Edit(g, r, g.Cols("longueur").Index, "30")
             Edit(g, r, g.Cols("largeur").Index, "20")
             Edit(g, r, g.Cols("hauteur").Index, "4")

@@ -1,4 +1,4 @@
-' Stands in for ComponentOne C1FlexGrid (C1.Win.C1FlexGrid.C1FlexGrid): a grid painted on a plain
+﻿' Stands in for ComponentOne C1FlexGrid (C1.Win.C1FlexGrid.C1FlexGrid): a grid painted on a plain
 ' Control, with fixed rows/columns as ordinary cells, a TextBox (or ComboBox) editor and check boxes.
 Imports System.ComponentModel
 
@@ -855,7 +855,7 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         ''' <summary>Ends the edit. Cancel discards it; otherwise ValidateEdit (which may keep the editor open),
-        ''' then the value is stored and AfterEdit raised. True when no edit remains open.</summary>
+        ''' then the value is stored, when it converts to the column's type, and AfterEdit raised. True when no edit remains open.</summary>
         Public Function FinishEditing(cancel As Boolean) As Boolean
             If _editor Is Nothing Then Return True
             If cancel Then HideEditor() : Return True
@@ -876,8 +876,10 @@ Namespace C1.Win.C1FlexGrid
                     If Equals(de.Value, editCombo.SelectedItem) Then value = de.Key
                 Next
             End If
-            Dim r = editRow, c = editCol
+            Dim r = editRow, c = editCol, t = Cols(c).DataType
             HideEditor()
+            ' A text that does not convert to the column's type is not taken: the cell keeps its value.
+            If t IsNot Nothing AndAlso TypeOf value Is String AndAlso Not t.IsInstanceOfType(value) AndAlso TypeOf Coerce(value, t) Is String Then Return True
             Me(r, c) = value
             RaiseEvent AfterEdit(Me, New RowColEventArgs(r, c))
             Return True

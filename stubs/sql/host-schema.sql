@@ -305,16 +305,16 @@ BEGIN
   SET RETURN_VALUE = 0;
 END$$
 
--- Purchase statistics of the note's lines, one per line (idLigneBL): for the note's store, negative
--- for a stock out, or with applyMagDest for the receiving store (idFourn). clientMode: the cost is the
--- sender's purchase price.
+-- Purchase statistics of the note's lines, one per line (idLigneBL) with the line's quantity, for a
+-- delivery and a return alike: for the note's store, or with applyMagDest for the receiving store
+-- (idFourn). clientMode: the cost is the sender's purchase price.
 CREATE PROCEDURE AddStatAFromBL(IN idBL INT, IN sortieStock TINYINT(1), IN clientMode TINYINT(1),
   IN applyMagDest TINYINT(1), OUT RETURN_VALUE INT)
 BEGIN
   INSERT INTO StatAchat (idMag, idArt, idMod, idCoul, idTail, idLong, `date`, prixAchat, prixVente, quantite, idLigneBL)
     SELECT IF(applyMagDest, b.idFourn, b.idMag), l.idArt, a.idMod, a.idCoul, a.idTail, a.idLong, b.dateLivr,
       IF(clientMode, COALESCE(l.prixAchatExpediteur, l.prixAchat), l.prixAchat), l.prixVente,
-      IF(sortieStock AND NOT applyMagDest, -l.quantite, l.quantite), l.id
+      l.quantite, l.id
     FROM LigneLivr l JOIN LivraisonRetour b ON b.id = l.idLivr JOIN Article a ON a.id = l.idArt
     WHERE l.idLivr = idBL;
   SET RETURN_VALUE = 0;

@@ -90,7 +90,7 @@ INSERT INTO LigneLivr (idLivr, idArt, quantite, prixAchat, prixVente, prixAchatE
 
 INSERT INTO StatAchat (idMag, idArt, idMod, idCoul, idTail, `date`, prixAchat, prixVente, quantite, idLigneBL)
   SELECT b.idMag, l.idArt, a.idMod, a.idCoul, a.idTail, b.dateLivr, l.prixAchat, l.prixVente,
-    IF(b.type = 2, -l.quantite, l.quantite), l.id
+    l.quantite, l.id
   FROM LigneLivr l JOIN LivraisonRetour b ON b.id = l.idLivr JOIN Article a ON a.id = l.idArt;
 
 -- Internal orders from the depot (idMag) to stores (idFourn), to be sent to the warehouse.
