@@ -1,4 +1,4 @@
-﻿' Stands in for ComponentOne C1FlexGrid (C1.Win.C1FlexGrid.C1FlexGrid): a grid painted on a plain
+' Stands in for ComponentOne C1FlexGrid (C1.Win.C1FlexGrid.C1FlexGrid): a grid painted on a plain
 ' Control, with fixed rows/columns as ordinary cells, a TextBox (or ComboBox) editor and check boxes.
 Imports System.ComponentModel
 
