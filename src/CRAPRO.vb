@@ -282,7 +282,7 @@ Module CRAPRO
                 ' Any exception ends the run. Notes committed earlier stay committed, later ones
                 ' are not processed, and the file is not archived.
                 My.Computer.FileSystem.DeleteFile(workFilename)
-                myStatus.Hide()
+                myStatus.Dispose()
                 logMessage.AddLine("EXCEPTION: " & ex.ToString(), frmExtendedMessage.MessageLevel.MOVEMENT)
                 My.Computer.FileSystem.WriteAllText(msgFullFilename & ".log", logMessage.GetMessage(), True)
                 hasError = True
@@ -292,7 +292,7 @@ NEXT_BL:
             logMessage.NewLine()
         Next
 
-        myStatus.Hide()
+        myStatus.Dispose()
         logMessage.AddLine()
 
         Select Case sepLst.Count
@@ -329,6 +329,8 @@ NEXT_BL:
             hasError = True
             Return "ERREUR: le retour client N°" & retourRef & " est introuvable!"
         End If
+        ' A file read again after an error may hold a return already received: it is not refunded twice.
+        If MSret.recu Then Return $"Retour client N°{retourRef} déjà reçu."
 
         Dim strErreur As String
         ' Stops at the first expected article that is missing or has a different quantity.

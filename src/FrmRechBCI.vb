@@ -59,37 +59,41 @@ Partial Public Class frmRechBCI
         End If
       Next
       Dim bRes As DialogResult = myForm.ShowDialog
-      If bRes = Windows.Forms.DialogResult.OK Then
-        Dim AffDal As New DetailDataContext(gTxMgr.cx)
-        Dim txt As Text.StringBuilder = New Text.StringBuilder
-        For Each kvp As KeyValuePair(Of Int32, Int32) In myForm.LstBons
-          ' At index 0 each order keeps the carrier from its own column 14. Otherwise the chosen
-          ' carrier applies to every order.
-          If cbTransporteur.SelectedIndex = 0 Then
-            txt.AppendLine(cXMLGen.GenCMDCLI(kvp.Key, def.transportMgr.idTransport(kvp.Value), False))
-          Else
-            txt.AppendLine(cXMLGen.GenCMDCLI(kvp.Key, def.transportMgr.idTransport(cbTransporteur.Text), False))
-          End If
-          ' Stock commitments are created inside the loop, before the file is saved.
-          AffDal.MS_CreaStockCom(kvp.Key)
-        Next
-        Dim res As String = cXMLGen.SaveCMDCLI(txt.ToString)
-        res = Utils.CompressFile(res)
-        SyvozaMessage.Show(String.Format("Le fichier {0} a été généré.", res), "Génération CMDCLI")
-        Syvoza.slCommun.Utils.LogOperation(gGlobalOptions.IdDepot, String.Format("L4 (CMDCLI): Génération {0} correspondant au(x) B.C. interne(s) {1}", My.Computer.FileSystem.GetName(res), lBuilder.Build), 0, 0, TypeOperation.Livraison, 0, False, False)
-      End If
-      ' Runs whether the dialog was accepted or not. Deletion errors are swallowed.
-      If myForm.LstNewBons.Count <> 0 Then
-        Try
+      Try
+        If bRes = Windows.Forms.DialogResult.OK Then
           Using AffDal As New DetailDataContext(gTxMgr.cx)
-            ' The base must build the columns before column 0 can be hidden.
-            For Each iCmd As Int32 In myForm.LstNewBons
-              AffDal.DeleteBC(iCmd)
+            Dim txt As Text.StringBuilder = New Text.StringBuilder
+            For Each kvp As KeyValuePair(Of Int32, Int32) In myForm.LstBons
+              ' At index 0 each order keeps the carrier from its own column 14. Otherwise the chosen
+              ' carrier applies to every order.
+              If cbTransporteur.SelectedIndex = 0 Then
+                txt.AppendLine(cXMLGen.GenCMDCLI(kvp.Key, def.transportMgr.idTransport(kvp.Value), False))
+              Else
+                txt.AppendLine(cXMLGen.GenCMDCLI(kvp.Key, def.transportMgr.idTransport(cbTransporteur.Text), False))
+              End If
+              ' Stock commitments are created inside the loop, before the file is saved.
+              AffDal.MS_CreaStockCom(kvp.Key)
             Next
+            Dim res As String = cXMLGen.SaveCMDCLI(txt.ToString)
+            res = Utils.CompressFile(res)
+            SyvozaMessage.Show(String.Format("Le fichier {0} a été généré.", res), "Génération CMDCLI")
+            Syvoza.slCommun.Utils.LogOperation(gGlobalOptions.IdDepot, String.Format("L4 (CMDCLI): Génération {0} correspondant au(x) B.C. interne(s) {1}", My.Computer.FileSystem.GetName(res), lBuilder.Build), 0, 0, TypeOperation.Livraison, 0, False, False)
           End Using
-        Catch ex As Exception
-        End Try
-      End If
+        End If
+      Finally
+        ' Runs whether the dialog was accepted or not, and after an error. Deletion errors are swallowed.
+        If myForm.LstNewBons.Count <> 0 Then
+          Try
+            Using AffDal As New DetailDataContext(gTxMgr.cx)
+              ' The base must build the columns before column 0 can be hidden.
+              For Each iCmd As Int32 In myForm.LstNewBons
+                AffDal.DeleteBC(iCmd)
+              Next
+            End Using
+          Catch ex As Exception
+          End Try
+        End If
+      End Try
     End Using
   End Sub
 

@@ -37,8 +37,8 @@ Friend Module STKETA
             End If
             Dim outFileName = format.SelectSaveFile
             ' Cancelling the save dialog returns before anything is written, leaving the
-            ' message file unarchived.
-            If outFileName Is Nothing Then Return
+            ' message file unarchived; its working copy is deleted.
+            If outFileName Is Nothing Then My.Computer.FileSystem.DeleteFile(fn) : Return
             Dim colisQtts As New Dictionary(Of Long, colisQtt)
             Dim db As New extFenbero.DetailDataContext(gTxMgr.cx)
             Try

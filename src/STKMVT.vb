@@ -40,10 +40,11 @@ Friend Module STKMVT
             Dim CodeRaisonEntree As String = ""
             Dim CodeRaisonSortie As String = ""
 
+            Dim writerCreaDir As StreamWriter = Nothing, writerSortieDir As StreamWriter = Nothing
             Try
                 Dim idColis As Long
-                Dim writerCreaDir As New StreamWriter(outFileNameCreaDir, False)
-                Dim writerSortieDir As New StreamWriter(outFileNameSortieDir, False)
+                writerCreaDir = New StreamWriter(outFileNameCreaDir, False)
+                writerSortieDir = New StreamWriter(outFileNameSortieDir, False)
                 Dim db As New DetailDataContext(gTxMgr.cx)
                 Dim Xdoc = XDocument.Load(fn)
                 ' Each item is one Mouvement element; the Value reads below take its matching child.
@@ -145,6 +146,9 @@ Friend Module STKMVT
                 End If
 
             Catch ex As Exception
+                ' The files are released, whatever the step that failed.
+                writerCreaDir?.Close()
+                writerSortieDir?.Close()
                 SolsysMessage.Show("Erreur d'écriture du fichier. Vérifiez que le fichier n'est pas ouvert dans une autre application.", ex.Message, "Analyse STKMVT", SolsysMessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End Using

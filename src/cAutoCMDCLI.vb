@@ -43,61 +43,64 @@ Partial Public Class cAutoCMDCLI
       frmCheckBCI.LstBons = lstBCI
       frmCheckBCI.AutoMode = True
 
-      If frmCheckBCI.ShowDialog = Windows.Forms.DialogResult.OK Then
-        Using dc As New DetailDataContext(gTxMgr.cx)
-
-          Dim idbc As Integer
-          Dim out As New System.Text.StringBuilder
-          ' Each key is passed to the generator and to stock reservation. Its value selects the
-          ' transport.
-          For Each key In frmCheckBCI.LstBons.Keys
-            idbc = frmCheckBCI.LstBons(key)
-
-            out.AppendLine(cXMLGen.GenCMDCLI(key, transportMgr.idTransport(idbc), False))
-            dc.MS_CreaStockCom(key)
-          Next
-
-          ' With no order kept, no file is written and result stays Nothing, so the caller skips
-          ' the FTP upload.
-          If frmCheckBCI.LstBons.Count <> 0 Then
-            result = cXMLGen.SaveCMDCLI(out.ToString)
-            ' result now holds the compressed file's path, so the log names and the upload use
-            ' that file.
-            result = Utils.CompressFile(result)
-
-            LogOperation(gGlobalOptions.IdDepot, "L4 (CMDCLI): Génération " & My.Computer.FileSystem.GetName(result) & " correspondant au(x) B.C. interne(s) " & lstNumBons.Build)
-            If frmCheckBCI.MessageLog.Length Then
-              frmCheckBCI.MessageLog.Insert(0, "Génération de " & frmCheckBCI.LstBons.Count & " commandes." & vbCrLf & vbCrLf)
-              My.Computer.FileSystem.WriteAllText(result & ".log", frmCheckBCI.MessageLog.ToString, False)
-
-            Else
-              My.Computer.FileSystem.WriteAllText(result & ".log", "Génération de " & frmCheckBCI.LstBons.Count & " bons de commandes réussie", False)
-            End If
-          Else
-            ' -- Aucun Bon n'a été validé --
-            frmCheckBCI.MessageLog.Insert(0, "AUCUN BON N'A ETE TRAITE FAUTE DE STOCKS" & vbCrLf & vbCrLf)
-            Show(frmCheckBCI.MessageLog.ToString, "Génération de commande automatique")
-          End If
-
-        End Using
-      Else
-        Show("Echec de la vérification des stocks", "Génération de commande automatique")
-      End If
-
-      ' Runs whether or not the dialog returned OK, so temporary orders are always removed. Delete
-      ' errors are swallowed, so the file path is still returned.
-      If frmCheckBCI.LstNewBons.Count Then
-        ' -- Supprimer les bons temporaires créés --
-        Try
+      Try
+        If frmCheckBCI.ShowDialog = Windows.Forms.DialogResult.OK Then
           Using dc As New DetailDataContext(gTxMgr.cx)
-            For Each no As Integer In frmCheckBCI.LstNewBons
-              dc.DeleteBC(no)
-            Next
-          End Using
-        Catch ex As Exception
 
-        End Try
-      End If
+            Dim idbc As Integer
+            Dim out As New System.Text.StringBuilder
+            ' Each key is passed to the generator and to stock reservation. Its value selects the
+            ' transport.
+            For Each key In frmCheckBCI.LstBons.Keys
+              idbc = frmCheckBCI.LstBons(key)
+
+              out.AppendLine(cXMLGen.GenCMDCLI(key, transportMgr.idTransport(idbc), False))
+              dc.MS_CreaStockCom(key)
+            Next
+
+            ' With no order kept, no file is written and result stays Nothing, so the caller skips
+            ' the FTP upload.
+            If frmCheckBCI.LstBons.Count <> 0 Then
+              result = cXMLGen.SaveCMDCLI(out.ToString)
+              ' result now holds the compressed file's path, so the log names and the upload use
+              ' that file.
+              result = Utils.CompressFile(result)
+
+              LogOperation(gGlobalOptions.IdDepot, "L4 (CMDCLI): Génération " & My.Computer.FileSystem.GetName(result) & " correspondant au(x) B.C. interne(s) " & lstNumBons.Build)
+              If frmCheckBCI.MessageLog.Length Then
+                frmCheckBCI.MessageLog.Insert(0, "Génération de " & frmCheckBCI.LstBons.Count & " commandes." & vbCrLf & vbCrLf)
+                My.Computer.FileSystem.WriteAllText(result & ".log", frmCheckBCI.MessageLog.ToString, False)
+
+              Else
+                My.Computer.FileSystem.WriteAllText(result & ".log", "Génération de " & frmCheckBCI.LstBons.Count & " bons de commandes réussie", False)
+              End If
+            Else
+              ' -- Aucun Bon n'a été validé --
+              frmCheckBCI.MessageLog.Insert(0, "AUCUN BON N'A ETE TRAITE FAUTE DE STOCKS" & vbCrLf & vbCrLf)
+              Show(frmCheckBCI.MessageLog.ToString, "Génération de commande automatique")
+            End If
+
+          End Using
+        Else
+          Show("Echec de la vérification des stocks", "Génération de commande automatique")
+        End If
+
+      Finally
+        ' Runs whether or not the dialog returned OK, and after an error, so temporary orders are always
+        ' removed. Delete errors are swallowed, so the file path is still returned.
+        If frmCheckBCI.LstNewBons.Count Then
+          ' -- Supprimer les bons temporaires créés --
+          Try
+            Using dc As New DetailDataContext(gTxMgr.cx)
+              For Each no As Integer In frmCheckBCI.LstNewBons
+                dc.DeleteBC(no)
+              Next
+            End Using
+          Catch ex As Exception
+
+          End Try
+        End If
+      End Try
     End Using
 
     Return result

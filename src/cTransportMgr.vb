@@ -50,7 +50,7 @@ Public Class cTransportMgr
     End Function
 
     ''' <summary>
-    ''' Any exception, including an idMag with no store row, gives -1.
+    ''' A store with no carrier, or any exception, including an idMag with no store row, gives -1.
     ''' </summary>
     Public Function idTransport(ByVal idMag As Integer) As Integer
         Try
@@ -61,6 +61,7 @@ Public Class cTransportMgr
                     Dim msg = New cTools.GlobalExceptionHandler()
                     msg.OnThreadException(New System.Threading.ThreadExceptionEventArgs(New cTools.SyvozaException("Transporteur non défini pour le magasin " & idMag, Nothing)))
                     msg = Nothing
+                    idTransport = -1
                 Else
                     idTransport = _idTransport
                 End If

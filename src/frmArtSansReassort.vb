@@ -93,7 +93,8 @@ Public Class frmArtSansReassort
     Private Sub DeleteException(ByVal idArt As Long, ByVal idMag As Integer)
         Using dc As New DetailDataContext(gTxMgr.cx)
             Dim art = dc.MS_ArtSansReassorts.FirstOrDefault(Function(a) a.idArt = idArt AndAlso a.idMag = idMag)
-            dc.MS_ArtSansReassorts.DeleteOnSubmit(art)
+            ' A record already gone (removed by another user) leaves nothing to delete.
+            If art IsNot Nothing Then dc.MS_ArtSansReassorts.DeleteOnSubmit(art)
             dc.SubmitChanges()
         End Using
     End Sub

@@ -70,11 +70,10 @@ Public Class frmCatExtInfo
             catExt.largeur = CInt(fgCat(r, "largeur"))
             catExt.longueur = CInt(fgCat(r, "longueur"))
             catExt.hauteur = CInt(fgCat(r, "hauteur"))
-            ' Changes are submitted row by row, so rows before an incomplete row are already saved
-            ' when the check stops the loop.
-            db.SubmitChanges()
 
         Next
+        ' Submitted once every row is complete, so an incomplete row stops the save of them all.
+        db.SubmitChanges()
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

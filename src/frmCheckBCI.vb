@@ -187,8 +187,8 @@ Public Class frmCheckBCI
                         row(coldef.desc) = Utils.GetArtDesc(dc, line.idArt)
                         row.Item(coldef.qteCom) = line.quantiteRest
                         ' Stock is read for the idMag of the order that first brings the article
-                        ' in; later orders for the same article reuse it.
-                        row.Item(coldef.qteStock) = (From st In dc.StockMags Where st.idArt = line.idArt And st.idMag = bc.idMag).FirstOrDefault.quantite
+                        ' in; later orders for the same article reuse it. No stock record is 0.
+                        row.Item(coldef.qteStock) = (From st In dc.StockMags Where st.idArt = line.idArt And st.idMag = bc.idMag Select st.quantite).FirstOrDefault
                         row(col.Index) = line.quantiteRest
                     End If
                 Next
@@ -221,6 +221,7 @@ Public Class frmCheckBCI
         Finally
             Me.fgResult.EndUpdate()
             dc.Dispose()
+            fm.Dispose()
         End Try
     End Function
 
@@ -414,6 +415,8 @@ Loop1:
         Dim srcLine As LigneCom
         Dim artId As Long
         Dim newId As Integer
+        ' The lists as they were, given back when the copies are not committed.
+        Dim oldBons As New Dictionary(Of Integer, Integer)(LstBons), nbNewBons As Integer = LstNewBons.Count
         Try
             'Un nouveaubc doit être crée à partir de son fournMag1 pour qu'un second bc soit créé avec tous les articles et quantités commandées.
             Syvoza.slConnect.defs.gTxMgr.StartTransaction()
@@ -488,9 +491,16 @@ Loop1:
             Syvoza.slConnect.defs.gTxMgr.CommitTransaction()
             fm.Hide()
         Catch ex As Exception
+            If Syvoza.slConnect.defs.gTxMgr.HasTransactionInProgress Then Syvoza.slConnect.defs.gTxMgr.RollbackTransaction()
+            LstBons.Clear()
+            For Each kv In oldBons
+                LstBons.Add(kv.Key, kv.Value)
+            Next
+            LstNewBons.RemoveRange(nbNewBons, LstNewBons.Count - nbNewBons)
             Throw New Syvoza.slTools.cTools.SyvozaException("Une erreur s'est produite lors de la sauvegarde des modifications des BCI", ex)
         Finally
             dc.Dispose()
+            fm.Dispose()
         End Try
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()

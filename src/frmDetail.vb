@@ -17,6 +17,11 @@ Public Class frmDetail
     ''' commands or each other.
     ''' </summary>
     Private Shared reappTimer As New System.Windows.Forms.Timer
+    ''' <summary>
+    ''' The last minute a tick has checked. Each tick checks every minute since, so a late or
+    ''' skipped tick still runs a restock due in between, once.
+    ''' </summary>
+    Private Shared lastMinute As Date = Now.Date.AddHours(Now.Hour).AddMinutes(Now.Minute - 1)
 
 #Region " Module "
 
@@ -25,8 +30,7 @@ Public Class frmDetail
     ''' would run once per call.
     ''' </summary>
     Shared Sub InitModule()
-        ' 60000 ms. A run happens only if a tick falls inside the configured minute, so the
-        ' interval must stay at or below one minute.
+        ' 60000 ms. A tick runs the restocks due since the minute the previous tick checked.
         reappTimer.Interval = 60000 'Timer d'une minute
 
         ' Starting before AddHandler is harmless: Tick needs the message loop, which cannot run
@@ -102,7 +106,8 @@ Public Class frmDetail
         End Using
 
         ' Applies the new settings without a restart: the timer runs only while at least one
-        ' schedule is active.
+        ' schedule is active. A timer started again does not catch up on the time it was stopped.
+        If Not reappTimer.Enabled Then lastMinute = Now.Date.AddHours(Now.Hour).AddMinutes(Now.Minute - 1)
         If My.Settings.ReaproAuto1Active OrElse My.Settings.ReaproAuto2Active Then reappTimer.Start() Else reappTimer.Stop()
     End Sub
 
@@ -205,19 +210,20 @@ Public Class frmDetail
 
     Private Shared Sub OnReapTimer(ByVal sender As Object, ByVal e As EventArgs)
 
-        ' A skipped tick is not retried, so a transaction still open through the whole configured
-        ' minute cancels that week's run.
+        ' A tick skipped while a transaction is open is caught up by the next one.
         If gTxMgr.HasTransactionInProgress Then Return
+        Dim since As Date = lastMinute
+        lastMinute = Now.Date.AddHours(Now.Hour).AddMinutes(Now.Minute)
 
         'Réassort automatique?
         If My.Settings.ReaproAuto1Active Then
             ' "dddd" uses the current culture, so ReaproAuto1Jour must hold the day name in that
             ' language ("lundi" under French); only case is ignored.
             If Now.ToString("dddd").ToLower = My.Settings.ReaproAuto1Jour.ToLower Then
-                If Now.Hour = My.Settings.ReaproAuto1Heure.Hour Then
-                    ' Hour and minute must both match, so the run is due only during that single
-                    ' minute.
-                    If Now.Minute = My.Settings.ReaproAuto1Heure.Minute Then
+                Dim due1 As Date = Today.AddHours(My.Settings.ReaproAuto1Heure.Hour).AddMinutes(My.Settings.ReaproAuto1Heure.Minute)
+                If due1 > since Then
+                    ' The configured minute is due once, at the first tick from that minute on.
+                    If due1 <= lastMinute Then
                         cAutoCMDCLI.AutoGenerateCMDCLI(My.Settings.ReaproAuto1NbrJours)
                     End If
                 End If
@@ -228,8 +234,9 @@ Public Class frmDetail
         ' the other on the same tick.
         If My.Settings.ReaproAuto2Active Then
             If Now.ToString("dddd").ToLower = My.Settings.ReaproAuto2Jour.ToLower Then
-                If Now.Hour = My.Settings.ReaproAuto2Heure.Hour Then
-                    If Now.Minute = My.Settings.ReaproAuto2Heure.Minute Then
+                Dim due2 As Date = Today.AddHours(My.Settings.ReaproAuto2Heure.Hour).AddMinutes(My.Settings.ReaproAuto2Heure.Minute)
+                If due2 > since Then
+                    If due2 <= lastMinute Then
                         cAutoCMDCLI.AutoGenerateCMDCLI(My.Settings.ReaproAuto2NbrJours)
                     End If
                 End If

@@ -387,8 +387,11 @@ Public Class frmLivrColis
 
     Private Sub frmLivrColis_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.F8 Then
+            ' A saved preparation closes the dialog, as the OK button does.
             If Not ValidateBLColis() Then
                 DialogResult = Windows.Forms.DialogResult.None
+            Else
+                DialogResult = Windows.Forms.DialogResult.OK
             End If
         End If
     End Sub
@@ -425,6 +428,8 @@ Public Class frmLivrColis
                 Try
                     db.MS_CreateArticleBidon(idNouvelArticle)
                 Catch ex As Exception
+                    ' No id: the save stops and is rolled back below.
+                    Throw
                 End Try
                 idArtGen = CLng(idNouvelArticle)
 
@@ -479,14 +484,14 @@ Public Class frmLivrColis
             Dim fileName_REFART As String = cXMLGen.SaveREFART(cXMLGen.GenREFART_BL(idBL))
             fileName_REFART = Utils.CompressFile(fileName_REFART)
 
-            dlg.Hide()
+            dlg.Dispose()
             SolsysMessage.Show("Les fichiers " & fileName & " et " & fileName_REFART & " ont été générés.", "Génération ANAPRO/REFART")
             slCommun.Utils.LogOperation(slCommun.defs.gGlobalOptions.IdDepot, "L4 (ANAPRO): Génération " & My.Computer.FileSystem.GetName(fileName) & " correspondant au bon fournisseur " & _
                    bonLivr.numero, CDbl(cTools.SubstringBefore(lblMontant.Text, "€").Trim), CInt(lblQte.Text), _
                    TypeOperation.SortieStock, 0, False, False)
         Catch ex As Exception
             slConnect.defs.gTxMgr.RollbackTransaction()
-            dlg.Hide()
+            dlg.Dispose()
             Throw New cTools.SolsysException("Erreur lors de la sauvegarde du bon", ex)
         End Try
 

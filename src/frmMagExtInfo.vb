@@ -104,13 +104,12 @@ Public Class frmMagExtInfo
     End Sub
     Private Sub ValidateData()
         Me.Validate() ' force la validation de la cellule courante
-        db.SubmitChanges()
         Dim mag_ext_info As MS_Mag
         For reelRow = 1 To fgMag.Rows.Count - 1
-            If CStr(fgMag(reelRow, "CodePays")).Length = 0 Then
+            If String.IsNullOrEmpty(CStr(fgMag(reelRow, "CodePays"))) Then
                 SyvozaMessage.Show("Tous les codes pays doivent être entrés", "Informations magasins")
                 ' btOK has a Cancel result in the designer, applied before Click runs. None keeps
-                ' the dialog open. Rows before this one are already saved.
+                ' the dialog open. Nothing is saved until every row is checked.
                 DialogResult = System.Windows.Forms.DialogResult.None
                 Exit Sub
             End If
@@ -124,8 +123,8 @@ Public Class frmMagExtInfo
             mag_ext_info.CodePays = hashExtInfo.Item(fgMag(reelRow, "id")).CodePays
             mag_ext_info.Ordre = hashExtInfo.Item(fgMag(reelRow, "id")).Ordre
             mag_ext_info.CommandeAuto = hashExtInfo.Item(fgMag(reelRow, "id")).CommandeAuto
-            db.SubmitChanges()
         Next
+        db.SubmitChanges()
         If hasMagOptChange Then
             SyvozaMessage.Show("Les options de bloquage ne seront prises en compte qu'après un redémarrage de Syvoza Détail.", "Informations magasins")
         End If

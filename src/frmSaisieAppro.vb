@@ -259,9 +259,10 @@ Public Class frmSaisieAppro
             Dim qLev As Integer = 1
             Dim newRowIdx As Integer
 
-            ' Accepts 1 to 10000. On cancel, the pending code is dropped, but the code already
-            ' written in the entry row stays there.
+            ' Accepts 1 to 10000. On cancel, the pending code is dropped, and so is the code
+            ' written in the entry row, which takes a new code again.
             If Not cTools.EnterInteger("Entrez la quantité par magasin", qLev, 1, 10000) Then
+                fgLignesBon(fgLignesBon.Rows.Count - 1, colDefBon.idArt) = Nothing
                 Me.currentIdArt = 0
                 Me.currentColis = Nothing
                 Me.currentArticle = Nothing
@@ -305,6 +306,8 @@ Public Class frmSaisieAppro
         ' keeps its first codeColis.
         If Not artInfoList.Keys.Contains(idArt) Then
             stkMag = (From s In db.StockMags Where s.idArt = idArt And s.idMag = gGlobalOptions.IdDepot).FirstOrDefault
+            ' An article the depot has no stock record for has none in stock.
+            If stkMag Is Nothing Then stkMag = New StockMag
 
             artInfoList.Add(idArt, New cArtInfo With {.qttStock = stkMag.quantite, .pv = stkMag.prixVente, .pam = stkMag.prixAchatMoy, .codeColis = idColis, .dernierPA = (From a In db.Articles Where a.id = idArt).FirstOrDefault.dernierPA})
 
@@ -358,14 +361,12 @@ Public Class frmSaisieAppro
 
             If CBool(currentRow.Item(colDefBon.isColis)) Then
                 ' A colis row adds each of its articles with the colis quantity as coefficient,
-                ' and adds the colis stock into qConsoDesColis once per row.
+                ' and the colis stock goes into qConsoDesColis once per colis code.
                 With (From c In db.MS_Colis Where c.id = currentCodeColis Select c.quantite, c.MS_ColisDetails).First
                     For Each colDet As MS_ColisDetail In .MS_ColisDetails
                         AddArticleToDetailBon(colDet.idArt, colDet.qtt, currentRow)
                     Next
-                    If qConsoDesColis.Keys.Contains(currentCodeColis) Then
-                        qConsoDesColis(currentCodeColis) += .quantite
-                    Else
+                    If Not qConsoDesColis.Keys.Contains(currentCodeColis) Then
                         qConsoDesColis(currentCodeColis) = .quantite
                     End If
 
@@ -378,8 +379,9 @@ Public Class frmSaisieAppro
 
         ' Subtracts what the grid orders of each colis, so a negative balance is a shortfall. For
         ' example, stock 5 with 2 per store for 3 stores gives 5 - 6 = -1, one colis missing.
+        ' Rows left out above (nothing ordered) are left out here too.
         For rowIdx As Integer = rowDefBon.firstDataRow To fgLignesBon.Rows.Count - 2
-            If CBool(fgLignesBon(rowIdx, colDefBon.isColis)) Then
+            If CBool(fgLignesBon(rowIdx, colDefBon.isColis)) AndAlso CInt(fgLignesBon(rowIdx, colDefBon.totQtt)) <> 0 Then
                 qConsoDesColis(fgLignesBon(rowIdx, colDefBon.idArt)) -= CInt(fgLignesBon(rowIdx, colDefBon.totQtt))
             End If
         Next
@@ -492,6 +494,8 @@ Public Class frmSaisieAppro
                 For colIdx As Integer = colDefBon.firstMagCol To Me.lastCol
 
                     idMag = fgLignesBon(rowDefBon.idMag, colIdx)
+                    ' A store with nothing (left) to order, such as one saved by an earlier try, gets no bon.
+                    If detailsBon(idMag).Values.Sum() = 0 Then Continue For
                     nbBon += 1
 
                     ' From the second store on, the bon is saved with AutoValidation and a
@@ -529,8 +533,9 @@ Public Class frmSaisieAppro
                     If Not .SuccessfullySaved Then
                         ' A failure on the first store ends the run with no bon created. Later
                         ' failures are reported and keep the dialog open, while the bons already
-                        ' created stay saved.
+                        ' created stay saved and their quantities leave the grid.
                         If nbBon = 1 Then
+                            My.Computer.FileSystem.DeleteFile(tempFile)
                             Return
                         End If
                         msgBC.AppendLine("Le bon n'a pas pu être créé pour le magasin " & CStr(fgLignesBon(rowDefBon.nomMag, colIdx)))
@@ -551,6 +556,9 @@ Public Class frmSaisieAppro
                                     DC.MS_LigneComs.InsertOnSubmit(New MS_LigneCom With {.idArtCol = fgLignesBon(rowIDx, colDefBon.idArt), _
                                                                                          .idCom = frmSCB.IdBon, _
                                                                                          .quantite = fgLignesBon(rowIDx, colIdx)})
+                                    ' Ordered: a new save after a later store's failure orders only the rest.
+                                    fgLignesBon(rowIDx, colDefBon.totQtt) = CInt(fgLignesBon(rowIDx, colDefBon.totQtt)) - CInt(fgLignesBon(rowIDx, colIdx))
+                                    fgLignesBon(rowIDx, colIdx) = 0
                                 End If
                             Next
                             DC.SubmitChanges()
@@ -808,7 +816,8 @@ Public Class frmSaisieAppro
     End Sub
 
     Private Sub fgColisList_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles fgColisList.DoubleClick
-        AddCodeColisToBon()
+        ' As for the button, only a data row is added.
+        If fgColisList.Row > 0 Then AddCodeColisToBon()
     End Sub
 
     Private Sub btCheckQtt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCheckQtt.Click

@@ -36,9 +36,9 @@ Public Class frmWebLivraisons
     Private Sub SearchBons()
         searching = True
         Using dc As New DetailDataContext(gTxMgr.cx)
-            ' Both bounds are exclusive and compare the full date and time, so the time of day set
-            ' on load also limits the range.
-            Dim q = From bon In dc.MS_WebLivrs Where bon.DateFinTraitement > dtpFrom.Value And bon.DateFinTraitement < dtpTo.Value
+            ' Whole days: from the start of the first day to the end of the last, whatever time of
+            ' day the pickers hold.
+            Dim q = From bon In dc.MS_WebLivrs Where bon.DateFinTraitement >= dtpFrom.Value.Date And bon.DateFinTraitement < dtpTo.Value.Date.AddDays(1)
                     Select bon
             Dim r As Row
             fgBons.Rows.Count = 1
@@ -53,8 +53,8 @@ Public Class frmWebLivraisons
         End Using
         searching = False
         ' The row changes made while filling were ignored, so the details for the row the grid
-        ' lands on are loaded here.
-        If fgBons.Rows.Count > 1 Then RefreshBon()
+        ' lands on are loaded here. With no note listed, no note's details stay shown.
+        If fgBons.Rows.Count > 1 Then RefreshBon() Else fgArticles.Rows.Count = 1 : fgColis.Rows.Count = 1 : fgArticlesColis.Rows.Count = 1
     End Sub
     Private currentIdBon As Integer = 0
     Private Sub RefreshBon()
@@ -165,6 +165,7 @@ Public Class frmWebLivraisons
             Try ' to follow the link
                 linkCell.Activate()
             Catch ex As Exception
+                Solsys.slTools.SolsysMessage.Show("Le lien de suivi n'a pas pu être ouvert.", ex.Message, "Livraisons Web")
             End Try
         End If
     End Sub

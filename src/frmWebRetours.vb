@@ -21,10 +21,10 @@ Public Class frmWebRetours
 
     Private Sub SearchRetours()
         Dim db As New Detail.DetailDataContext(gTxMgr.cx)
-        ' Both bounds are strict, and dtpTo holds the time of day it was set to, not the end of
-        ' the day.
+        ' Whole days: from the start of the first day to the end of the last, whatever time of
+        ' day the pickers hold.
         Dim l = From ret As Detail.MS_RetourWeb In db.MS_RetourWebs _
-                Where ret.DateRetour > dtpFrom.Value And ret.DateRetour < dtpTo.Value _
+                Where ret.DateRetour >= dtpFrom.Value.Date And ret.DateRetour < dtpTo.Value.Date.AddDays(1) _
                 Select ret
         fgRetoursList.Rows.Count = 1
         For Each ret In l
@@ -90,17 +90,17 @@ Public Class frmWebRetours
                            Where ret.id = CInt(jr.Item(6))).FirstOrDefault
                 If Not rtr Is Nothing Then
                     rtr.rembourse = jr.Item(5)
-                End If
-                If jr.Item(5) Then
-                    ' This runs even when no return was found for the id, and it runs before the
-                    ' flags are submitted.
-                    g.ChangeSalePayment(jr.Item(10), jr.Item(8), jr.Item(9))
+                    db.SubmitChanges()
+                    ' The payment changes only for a return found, once its refund flag is saved.
+                    If jr.Item(5) Then
+                        g.ChangeSalePayment(jr.Item(10), jr.Item(8), jr.Item(9))
+                    End If
                 End If
             End If
         Next
-        ' All refund flags are written in this one call, after the loop.
         db.SubmitChanges()
         g = Nothing
+        db.Dispose()
     End Sub
 
 

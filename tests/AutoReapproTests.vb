@@ -83,15 +83,20 @@ Public Class AutoReapproTests
         Assert.Equal(0, CInt(Exec("SELECT COUNT(*) FROM Commande WHERE idMag = 9701")))
     End Sub
 
+    ''' <summary>A tick late by two minutes (the last one checked three minutes ago) still runs the restock, once.</summary>
     <Fact>
     Sub TimerRunsRestockAtScheduledMinute()
         Settings.ReaproAuto1Active = True
         Settings.ReaproAuto1Jour = Now.ToString("dddd")
-        Settings.ReaproAuto1Heure = Now
+        Settings.ReaproAuto1Heure = Now.AddMinutes(-2)
         Settings.ReaproAuto1NbrJours = 3
         Settings.ReaproAuto2Active = False
+        Const flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        GetType(frmDetail).GetField("lastMinute", flags).SetValue(Nothing, Now.AddMinutes(-3))
         Try
-            GetType(frmDetail).GetMethod("OnReapTimer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Nothing, EventArgs.Empty})
+            For i = 1 To 2
+                GetType(frmDetail).GetMethod("OnReapTimer", flags).Invoke(Nothing, {Nothing, EventArgs.Empty})
+            Next
         Finally
             Settings.ReaproAuto1Active = False
         End Try

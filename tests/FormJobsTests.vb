@@ -158,6 +158,12 @@ Public Class FormJobsTests
             For i = 1 To g.Rows.Count - 1
                 If g(i, "Transporteur") Is Nothing Then Edit(g, i, g.Cols("Transporteur").Index, "FORM9750")
             Next
+            ' Store C's country code left empty: nothing is saved, the dialog stays open.
+            Edit(g, RowOf(g, g.Cols("id").Index, SC), g.Cols("CodePays").Index, "")
+            m.btOK.PerformClick()
+            Assert.True(m.Visible)
+            Assert.Equal("FR", Exec("SELECT CodePays FROM MS_Mag WHERE idMag = 9751"))
+            Edit(g, RowOf(g, g.Cols("id").Index, SC), g.Cols("CodePays").Index, "FR")
             m.btOK.PerformClick()
         End Sub)
         Try
@@ -243,7 +249,9 @@ Public Class FormJobsTests
             Assert.True(lc.Visible)
             Edit(g, 5, 2, "2")
             Assert.False(lc.lblErreurReste.Visible)
-            lc.btOK.PerformClick()
+            ' F8 saves as OK does, and closes the dialog.
+            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lc, {New KeyEventArgs(Keys.F8)})
+            Assert.Equal(DialogResult.OK, lc.DialogResult)
         End Sub)
         Run(open)
         Dim colis = CLng(Exec("SELECT id FROM MS_Colis WHERE idMod = 9750 AND idCoul = 9750"))
@@ -279,12 +287,16 @@ Public Class FormJobsTests
         TestAnswers.Answers.Enqueue({SA, SB})
         OnForm("frmSaisieAppro", Sub(f)
             Dim a = CType(f, frmSaisieAppro), g = a.fgLignesBon
+            Edit(g, 3, 1, "97511")      ' quantity prompt cancelled: the entry row takes a code again
+            Assert.Null(g(3, 1))
             TestAnswers.Answers.Enqueue("2")
             Edit(g, 3, 1, "97511")      ' 2 per store
             Edit(g, 3, 4, "3")          ' store B: 3
             Assert.Equal(5, CInt(g(3, 2)))
             a.cbCat.SelectedValue = 9750
             a.cbFourn.SelectedValue = 9754
+            DoubleClick(a.fgColisList, 0)       ' on the header: nothing added
+            Assert.Equal(5, g.Rows.Count)
             a.fgColisList.Select(RowOf(a.fgColisList, 0, 97520), 0)
             TestAnswers.Answers.Enqueue("1")
             a.btAddCodeToBon.PerformClick()     ' 1 parcel per store
@@ -307,14 +319,24 @@ Public Class FormJobsTests
     <Fact>
     Sub SaisieAppro_ShortStockOfArticlesAndParcelsOrdersNothing()
         ApproStock(3, 3, 1)
+        Exec("INSERT INTO MS_Colis (id, idMod, idCoul, quantite, qttImmo) VALUES (97521, 9750, 9751, 5, 0);
+            INSERT INTO MS_ColisDetail (idColis, idArt, qtt) VALUES (97521, 97513, 1)")
         Dim report As String = Nothing
         TestAnswers.Answers.Enqueue({SA, SB})
         OnForm("frmSaisieAppro", Sub(f)
-            Dim a = CType(f, frmSaisieAppro)
+            Dim a = CType(f, frmSaisieAppro), g = a.fgLignesBon
             TestAnswers.Answers.Enqueue("2")
-            Edit(a.fgLignesBon, 3, 1, "97511")
+            Edit(g, 3, 1, "97511")
+            ' Parcel 97520 on two lines (its stock counts once); 97521 ordered, then not at all.
+            For r = 4 To 6
+                TestAnswers.Answers.Enqueue("1")
+                Edit(g, r, 1, If(r = 6, "97521", "97520"))
+            Next
+            Edit(g, 6, 3, "0")
+            Edit(g, 6, 4, "0")
             TestAnswers.Answers.Enqueue("1")
-            Edit(a.fgLignesBon, 4, 1, "97520")
+            Edit(g, 7, 1, "97501")              ' no stock record at the depot: none in stock
+            Assert.Equal(9, g.Rows.Count)
             ' The report shows for real (no test answer); the entry stays open.
             TestAnswers.Silent = False
             OnForm("frmExtendedMessage", Sub(m)
@@ -329,11 +351,37 @@ Public Class FormJobsTests
         End Sub)
         Run(AddressOf frmDetail.PrepareCMDCLI_Appro)
 
-        Assert.Equal({"Il manque 1 colis en stock pour le code colis 97520",
+        Assert.Equal({"Il manque 3 colis en stock pour le code colis 97520",
+                      "La quantité commandée pour l'article 97501 (2) est supérieure à la quantité en stock (0)",
                       "La quantité commandée pour l'article 97511 (4) est supérieure à la quantité en stock (3)",
-                      "La quantité commandée pour l'article 97512 (4) dans le colis 97520 est supérieure à la quantité en stock (3)"},
+                      "La quantité commandée pour l'article 97512 (8) dans le colis 97520 est supérieure à la quantité en stock (3)"},
                      report.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries))
         Assert.Equal(0, CInt(Exec("SELECT COUNT(*) FROM Commande WHERE idMag = 9750")))
+    End Sub
+
+    <Fact>
+    Sub SaisieAppro_SavedAgainAfterAStoreFailedOrdersOnlyTheRest()
+        ApproStock(20, 10, 5)
+        ' The order of store B is refused once (a database error), then taken.
+        Exec("CREATE TRIGGER Refus9752 BEFORE INSERT ON Commande FOR EACH ROW IF NEW.idFourn = 9752 THEN SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'refus'; END IF")
+        TestAnswers.Answers.Enqueue({SA, SB})
+        Try
+            OnForm("frmSaisieAppro", Sub(f)
+                Dim a = CType(f, frmSaisieAppro), g = a.fgLignesBon
+                TestAnswers.Answers.Enqueue("2")
+                Edit(g, 3, 1, "97511")
+                a.btOK.PerformClick()
+                Assert.True(a.Visible)
+                Assert.Equal({2, 0, 2}, {CInt(g(3, 2)), CInt(g(3, 3)), CInt(g(3, 4))})
+                Exec("DROP TRIGGER Refus9752")
+                a.btOK.PerformClick()
+            End Sub)
+            Run(AddressOf frmDetail.PrepareCMDCLI_Appro)
+        Finally
+            Exec("DROP TRIGGER IF EXISTS Refus9752")
+        End Try
+
+        Assert.Equal("9751:97511:2 9752:97511:2", Pairs("Commande c JOIN LigneCom l ON l.idCom = c.id", "CONCAT(c.idFourn, ':', l.idArt)", "l.quantiteCom", "c.idMag = 9750"))
     End Sub
 
     <Fact>
@@ -374,12 +422,12 @@ Public Class FormJobsTests
 
     <Fact>
     Sub CheckBCI_ShareOutOfShortStock()
-        ' X (97501): stock 10 for 2 + 5 + 6; Y (97502): no stock for 3 + 1, order 9755 has Y alone.
+        ' X (97501): stock 10 for 2 + 5 + 6; Y (97502): no stock record for 3 + 1, order 9755 has Y alone.
         Exec("INSERT INTO Commande (id, idMag, idFourn, numero, dateCom, tempo) VALUES (9752, 9750, 9751, 'F9752', NOW(), 0), (9753, 9750, 9752, 'F9753', NOW(), 0),
               (9754, 9750, 9753, 'F9754', NOW(), 0), (9755, 9750, 9752, 'F9755', NOW(), 0);
             INSERT INTO LigneCom (idCom, idArt, quantiteCom, quantiteRest, prixAchat, prixVente) VALUES (9752, 97501, 2, 2, 1, 2), (9753, 97501, 5, 5, 1, 2),
               (9754, 97501, 6, 6, 1, 2), (9754, 97502, 3, 3, 1, 2), (9755, 97502, 1, 1, 1, 2);
-            INSERT INTO StockMag (idArt, idMag, quantite, prixAchatMoy, prixVente, PVSolde, alarm1, alarm2, alarm3) VALUES (97501, 9750, 10, 1, 2, 2, 0, 0, 0), (97502, 9750, 0, 1, 2, 2, 0, 0, 0)")
+            INSERT INTO StockMag (idArt, idMag, quantite, prixAchatMoy, prixVente, PVSolde, alarm1, alarm2, alarm3) VALUES (97501, 9750, 10, 1, 2, 2, 0, 0, 0)")
         Using f As New frmCheckBCI
             For Each bc In {9752, 9753, 9754, 9755}
                 f.LstBons.Add(bc, bc - 9000)
@@ -411,6 +459,30 @@ Public Class FormJobsTests
     End Sub
 
     <Fact>
+    Sub CheckBCI_FailedSaveKeepsNothingAndGivesTheOrdersBack()
+        ' Two short orders of 97501 (stores A then B); B's order is deleted by another user before OK.
+        Exec("INSERT INTO Commande (id, idMag, idFourn, numero, dateCom, tempo) VALUES (9756, 9750, 9751, 'F9756', NOW(), 0), (9757, 9750, 9752, 'F9757', NOW(), 0);
+            INSERT INTO LigneCom (idCom, idArt, quantiteCom, quantiteRest, prixAchat, prixVente) VALUES (9756, 97501, 4, 4, 1, 2), (9757, 97501, 4, 4, 1, 2);
+            INSERT INTO StockMag (idArt, idMag, quantite, prixAchatMoy, prixVente, PVSolde, alarm1, alarm2, alarm3) VALUES (97501, 9750, 6, 1, 2, 2, 0, 0, 0)")
+        Using f As New frmCheckBCI
+            f.LstBons.Add(9756, SA)
+            f.LstBons.Add(9757, SB)
+            f.Show()
+            f.btRepartAll.PerformClick()
+            Exec("DELETE FROM LigneCom WHERE idCom = 9757; DELETE FROM Commande WHERE id = 9757")
+            Try
+                Assert.ThrowsAny(Of Exception)(Sub() f.btOK.PerformClick())
+                Assert.False(Solsys.slConnect.defs.gTxMgr.HasTransactionInProgress)
+            Finally
+                If Solsys.slConnect.defs.gTxMgr.HasTransactionInProgress Then Solsys.slConnect.defs.gTxMgr.RollbackTransaction()
+            End Try
+            Assert.Equal(0, CInt(Exec("SELECT COUNT(*) FROM Commande WHERE idMag = 9750 AND tempo = 1")))
+            Assert.Equal({9756, 9757}, f.LstBons.Keys.OrderBy(Function(i) i))
+            Assert.Empty(f.LstNewBons)
+        End Using
+    End Sub
+
+    <Fact>
     Sub ExcludeReapproAddsEveryVariantOfACodeOrOfAFile()
         Dim file = IO.Path.Combine(NewFolder(), "codes.csv")
         IO.File.WriteAllLines(file, {"97501;Chemise", "", "97999"})
@@ -426,31 +498,36 @@ Public Class FormJobsTests
             Dim ticked = Function(art As String) String.Join(",", Enumerable.Range(2, g.Cols.Count - 2).
                 Where(Function(c) CBool(If(g(g.FindRow(art, 2, 0, True, True, False), c), False))).Select(Function(c) g(1, c)))
             Assert.Equal({"9751,9752", "9751,9752", "9753"}, {ticked("97511"), ticked("97513"), ticked("97502")})
+            ' Unticking a record another user has already removed.
+            Exec("DELETE FROM MS_ArtSansReassort WHERE idArt = 97501 AND idMag = 9753")
+            Tick(g, g.FindRow("97501", 2, 0, True, True, False), Enumerable.Range(2, g.Cols.Count - 2).Single(Function(c) CInt(g(1, c)) = SC))
             f.Close()
         End Sub)
         Run(AddressOf frmDetail.ExcludeReappro)
 
-        Assert.Equal("97501:9753 97502:9753 97511:9751 97511:9752 97512:9751 97512:9752 97513:9751 97513:9752",
+        Assert.Equal("97502:9753 97511:9751 97511:9752 97512:9751 97512:9752 97513:9751 97513:9752",
                      Pairs("MS_ArtSansReassort", "idArt", "idMag", "idArt BETWEEN 97500 AND 97999"))
     End Sub
 
     <Fact>
     Sub RetoursWebRefundChangesThePayment()
-        Exec("DELETE FROM MS_RetourWeb WHERE RefColis LIKE 'W9750%'; DELETE FROM TicketPaiement WHERE idTicket = 97501; DELETE FROM Ticket WHERE id = 97501;
-            INSERT INTO Ticket (id, idCaisse, idVendeur, montant, heure) VALUES (97501, 0, 0, -40, NOW());
-            INSERT INTO TicketPaiement (idTicket, type, libelle, montant) VALUES (97501, 0, 'TEMPWEB.', -40);
+        ' W9750E comes back later today, W9750F at the very start of the first day searched.
+        Exec("DELETE FROM MS_RetourWeb WHERE RefColis LIKE 'W9750%'; DELETE FROM TicketPaiement WHERE idTicket IN (97501, 97502); DELETE FROM Ticket WHERE id IN (97501, 97502);
+            INSERT INTO Ticket (id, idCaisse, idVendeur, montant, heure) VALUES (97501, 0, 0, -40, NOW()), (97502, 0, 0, -15, NOW());
+            INSERT INTO TicketPaiement (idTicket, type, libelle, montant) VALUES (97501, 0, 'TEMPWEB.', -40), (97502, 0, 'TEMPWEB.', -15);
             INSERT INTO MS_RetourWeb (idTicket, RefColis, CodeClient, DateRetour, recu, rembourse, total, idTicketRetour) VALUES
               (0, 'W9750A', 'C1', NOW() - INTERVAL 1 DAY, 1, 0, 40, 97501), (0, 'W9750B', 'C2', NOW() - INTERVAL 1 DAY, 0, 0, 10, NULL),
-              (0, 'W9750C', 'C3', NOW() - INTERVAL 1 DAY, 1, 1, 20, NULL), (0, 'W9750D', 'C4', NOW() - INTERVAL 40 DAY, 1, 0, 30, NULL)")
+              (0, 'W9750C', 'C3', NOW() - INTERVAL 1 DAY, 1, 1, 20, NULL), (0, 'W9750D', 'C4', NOW() - INTERVAL 40 DAY, 1, 0, 30, NULL),
+              (0, 'W9750E', 'C5', CURDATE() + INTERVAL 1 DAY - INTERVAL 1 SECOND, 1, 0, 15, 97502), (0, 'W9750F', 'C6', CURDATE() - INTERVAL 30 DAY, 1, 0, 5, NULL)")
         OnForm("frmWebRetours", Sub(f)
             Dim w = CType(f, frmWebRetours), g = w.fgRetoursList
             Dim mine = Function() Enumerable.Range(1, g.Rows.Count - 1).Select(Function(r) CStr(g(r, 0))).Where(Function(s) s.StartsWith("W9750")).OrderBy(Function(s) s).ToArray
             w.btSearch.PerformClick()
-            Assert.Equal({"W9750A"}, mine())
+            Assert.Equal({"W9750A", "W9750E", "W9750F"}, mine())
             w.chkIncludeNonRecus.Checked = True
             w.chkIncludeRemb.Checked = True
             w.btSearch.PerformClick()
-            Assert.Equal({"W9750A", "W9750B", "W9750C"}, mine())
+            Assert.Equal({"W9750A", "W9750B", "W9750C", "W9750E", "W9750F"}, mine())
             ' Not received: no refund. Payment type refused: unticked again. Then by cheque.
             Dim rB = RowOf(g, 0, "W9750B"), rA = RowOf(g, 0, "W9750A")
             Tick(g, rB, 5)
@@ -465,19 +542,28 @@ Public Class FormJobsTests
             End Sub)
             Tick(g, rA, 5)
             Assert.True(CBool(g(rA, 5)))
+            ' A return ticked, then removed by another user before OK: its sale's payment stays.
+            OnForm("frmWebRetoursPayment", Sub(p)
+                CType(p, frmWebRetoursPayment).rbChèque.Checked = True
+                CType(p, frmWebRetoursPayment).btOK.PerformClick()
+            End Sub)
+            Tick(g, RowOf(g, 0, "W9750E"), 5)
+            Exec("DELETE FROM MS_RetourWeb WHERE RefColis = 'W9750E'")
             w.btOK.PerformClick()
         End Sub)
         Run(AddressOf frmDetail.RetoursWeb)
 
-        Assert.Equal("W9750A:1 W9750B:0 W9750C:1 W9750D:0", Pairs("MS_RetourWeb", "RefColis", "rembourse", "RefColis LIKE 'W9750%'"))
+        Assert.Equal("W9750A:1 W9750B:0 W9750C:1 W9750D:0 W9750F:0", Pairs("MS_RetourWeb", "RefColis", "rembourse", "RefColis LIKE 'W9750%'"))
         Assert.Equal("2/Chèque/-40.00", Exec("SELECT CONCAT(type, '/', libelle, '/', montant) FROM TicketPaiement WHERE idTicket = 97501"))
+        Assert.Equal("0/TEMPWEB.", Exec("SELECT CONCAT(type, '/', libelle) FROM TicketPaiement WHERE idTicket = 97502"))
     End Sub
 
     <Fact>
     Sub LivraisonsWebShowsParcelsAndTrackingLinks()
         Exec("DELETE FROM MS_WebLivrColisDetail WHERE idWebColis BETWEEN 9750 AND 9752; DELETE FROM MS_WebLivrColis WHERE idWebLivr IN (9750, 9751);
-            DELETE FROM MS_WebLivrDetail WHERE idWebLivr IN (9750, 9751); DELETE FROM MS_WebLivr WHERE id IN (9750, 9751);
-            INSERT INTO MS_WebLivr (id, OrdrePrep, NbColis, DateFinTraitement) VALUES (9750, 'WEB9750', 3, NOW() - INTERVAL 1 DAY), (9751, 'WEB9751', 1, NOW() - INTERVAL 40 DAY);
+            DELETE FROM MS_WebLivrDetail WHERE idWebLivr IN (9750, 9751); DELETE FROM MS_WebLivr WHERE id BETWEEN 9750 AND 9753;
+            INSERT INTO MS_WebLivr (id, OrdrePrep, NbColis, DateFinTraitement) VALUES (9750, 'WEB9750', 3, NOW() - INTERVAL 1 DAY), (9751, 'WEB9751', 1, NOW() - INTERVAL 40 DAY),
+              (9752, 'WEB9752', 0, CURDATE() + INTERVAL 1 DAY - INTERVAL 1 SECOND), (9753, 'WEB9753', 0, CURDATE() - INTERVAL 30 DAY);
             INSERT INTO MS_WebLivrDetail (idWebLivr, idArt, qteCom, qteLivr) VALUES (9750, 97501, 2, 2), (9750, 97502, 3, 1);
             INSERT INTO MS_WebLivrColis (id, idWebLivr, rang, transport, reference) VALUES (9750, 9750, 1, 'Colissimo Expert', 'CX9750'),
               (9751, 9750, 2, 'Chronopost 13h', 'CH9751'), (9752, 9750, 3, 'Coursier', 'K9752');
@@ -487,6 +573,9 @@ Public Class FormJobsTests
             Dim rows = Function(g As C1FlexGrid) Enumerable.Range(1, g.Rows.Count - 1).Select(Function(r) String.Join(":", Enumerable.Range(0, g.Cols.Count).Select(Function(c) g(r, c)))).ToArray
             w.btSearch.PerformClick()
             Assert.DoesNotContain(rows(w.fgBons), Function(s) s.Contains("WEB9751"))
+            ' Whole days: later today and the very start of the first day are in.
+            Assert.Contains(rows(w.fgBons), Function(s) s.Contains("WEB9752"))
+            Assert.Contains(rows(w.fgBons), Function(s) s.Contains("WEB9753"))
             w.fgBons.Select(RowOf(w.fgBons, 1, "WEB9750"), 1)
             Assert.Equal({"97501:2:2", "97502:3:1"}, rows(w.fgArticles).OrderBy(Function(s) s))
             Dim link = Function(rang As Integer) w.fgColis(RowOf(w.fgColis, 1, rang), 3)
@@ -497,6 +586,11 @@ Public Class FormJobsTests
             Assert.Equal("Coursier", link(3))
             w.fgColis.Select(RowOf(w.fgColis, 1, 2), 1)
             Assert.Equal({"97502:1"}, rows(w.fgArticlesColis))
+            ' A search that finds no note shows no note's details.
+            w.dtpFrom.Value = #2000-01-01#
+            w.dtpTo.Value = #2000-01-02#
+            w.btSearch.PerformClick()
+            Assert.Equal({1, 1, 1, 1}, {w.fgBons.Rows.Count, w.fgArticles.Rows.Count, w.fgColis.Rows.Count, w.fgArticlesColis.Rows.Count})
             w.btFermer.PerformClick()
         End Sub)
         Run(AddressOf frmDetail.LivraisonsWeb)

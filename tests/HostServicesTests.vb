@@ -72,6 +72,13 @@ Public Class HostServicesTests
         Assert.Equal("TEMPWEB.", Exec($"SELECT libelle FROM TicketPaiement WHERE idTicket = {ticket}"))
         Assert.Equal(5, CInt(Exec($"SELECT quantite FROM StockMag WHERE idArt = 91002 AND idMag = {depot}")))
 
+        ' The same return in a file read again: already received, not refunded twice.
+        TestAnswers.Answers.Enqueue(ReceivedCRAPRO("CRAPRO_W9101b.xml", "W9101", 91002, 2))
+        TestAnswers.Answers.Enqueue(DialogResult.Yes)
+        extFenbero.CRAPRO.Read()
+        Assert.Equal(5, CInt(Exec($"SELECT quantite FROM StockMag WHERE idArt = 91002 AND idMag = {depot}")))
+        Assert.Equal(ticket, CInt(Exec("SELECT idTicketRetour FROM MS_RetourWeb WHERE RefColis = 'W9101'")))
+
         ' frmWebRetours then records how the refund was paid.
         Dim sales As New Syvoza.DataInterface.cSales(Solsys.slConnect.defs.gDBConfigMgr.cxString, 9103, depot)
         sales.ChangeSalePayment(ticket, Solsys.DataInterface.PaymentType.Chèque, "Chèque")

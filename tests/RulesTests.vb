@@ -76,8 +76,12 @@ Public Class RulesTests
         TestAnswers.Answers.Clear()
         Assert.Equal(1, CInt(Exec("SELECT COUNT(*) FROM MS_Transport WHERE transporteur = 'T9566'")))
 
+        ' A store with no carrier: -1, as for any other failure.
+        Exec("INSERT INTO MS_Mag (idMag, CodePays) VALUES (9566, 'FR')")
+        Assert.Equal(-1, mgr.idTransport(9566))
+
         ' Used by a store: kept; once unused: deleted from the table and the cache.
-        Exec($"INSERT INTO MS_Mag (idMag, CodePays, idTransport) VALUES (9566, 'FR', {id})")
+        Exec($"UPDATE MS_Mag SET idTransport = {id} WHERE idMag = 9566")
         Assert.False(mgr.DeleteTransport(id))
         Assert.Equal(1, CInt(Exec($"SELECT COUNT(*) FROM MS_Transport WHERE id = {id}")))
         Exec("DELETE FROM MS_Mag WHERE idMag = 9566")
@@ -162,5 +166,11 @@ Public Class RulesTests
             JOIN StockMag s ON s.idArt = l.idArt AND s.idMag = 9572 WHERE l.idLivr = 9572"))
         Assert.Equal(5, CInt(Exec("SELECT quantite FROM StatAchat WHERE idArt = 95073")))
         Assert.Equal("2024-01-01", Exec("SELECT DATE_FORMAT(dateLivr, '%Y-%m-%d') FROM LivraisonRetour WHERE id = 9572"))
+
+        ' The next file, with no error, is archived.
+        TestAnswers.Answers.Enqueue(Received("CRAPRO_9574.xml", <CRAPRO><%= Appro("9574/B9574", (95074, 3)) %></CRAPRO>))
+        TestAnswers.Answers.Enqueue(DialogResult.Yes)
+        CRAPRO.Read()
+        Assert.True(IO.File.Exists(Utils.DirectoryOut & "Archives/CRAPRO_9574.xml"))
     End Sub
 End Class
