@@ -789,6 +789,8 @@ Public Class frmSaisieAppro
             End With
         Next
         fgColisList.AutoSizeCols()
+        ' The row change raised by the first row came before its code: the current row is loaded now.
+        fgColisList_RowColChange(fgColisList, EventArgs.Empty)
     End Sub
 
     Private Sub chkAllCat_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAllCat.CheckedChanged

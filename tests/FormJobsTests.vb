@@ -295,11 +295,11 @@ Public Class FormJobsTests
             Assert.Equal(5, CInt(g(3, 2)))
             a.cbCat.SelectedValue = 9750
             a.cbFourn.SelectedValue = 9754
-            DoubleClick(a.fgColisList, 0)       ' on the header: nothing added
-            Assert.Equal(5, g.Rows.Count)
-            a.fgColisList.Select(RowOf(a.fgColisList, 0, 97520), 0)
+            ' The list's current row, its one parcel, is the one the button adds.
             TestAnswers.Answers.Enqueue("1")
             a.btAddCodeToBon.PerformClick()     ' 1 parcel per store
+            DoubleClick(a.fgColisList, 0)       ' on the header: nothing added
+            Assert.Equal(6, g.Rows.Count)
             a.btOK.PerformClick()
         End Sub)
         Run(AddressOf frmDetail.PrepareCMDCLI_Appro)

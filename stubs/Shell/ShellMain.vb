@@ -9,6 +9,8 @@ Public Module ShellMain
     <STAThread>
     Public Sub Main()
         Application.EnableVisualStyles()
+        ' An error a module's dialog leaves to the host is shown, and the program goes on.
+        AddHandler Application.ThreadException, Sub(s, e) MessageBox.Show(e.Exception.ToString, "Erreur", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Dim settings = ConfigurationManager.AppSettings
         Solsys.slConnect.defs.gTxMgr.Open(settings("ConnectionString"))
         Solsys.slCommun.defs.gGlobalOptions.IdDepot = CInt(settings("IdDepot"))
