@@ -127,8 +127,8 @@ Module CRAPRO
             Try
                 ' A new context for each note, so the changes of a refused note are not saved with the next one.
                 MSDB = New DetailDataContext(gTxMgr.cx) : MSDB.LoadOptions = lo
-                Dim mars As LivraisonRetour = (From bl In MSDB.LivraisonRetours Where bl.id = idBon).FirstOrDefault()
-                If mars Is Nothing Then
+                Dim bonLivr As LivraisonRetour = (From bl In MSDB.LivraisonRetours Where bl.id = idBon).FirstOrDefault()
+                If bonLivr Is Nothing Then
                     SolsysMessage.Show($"Le bon de livraison/retour N° {blNum} ({idBon}) associé est introuvable.", "Analyse CRAPRO")
                     logMessage.AddLineFormat("Le bon de livraison/retour N° {0} ({1}) associé est introuvable.", blNum, idBon)
                     hasError = True
@@ -139,18 +139,18 @@ Module CRAPRO
                 gTxMgr.StartTransaction()
                 MSDB.Transaction = gTxMgr.CurrentTransaction()
 
-                Dim brTypeArr = CType(mars.type, TypeBonLivraison)
-                If brTypeArr = TypeBonLivraison.Livraison Then
+                Dim typeBon = CType(bonLivr.type, TypeBonLivraison)
+                If typeBon = TypeBonLivraison.Livraison Then
                     strStatus = "livraison"
                 Else
                     strStatus = "retour"
                 End If
                 logMessage.AddLineFormat(frmExtendedMessage.MessageLevel.DEFAULT, "Bon de {0} N° {1}", strStatus, blNum)
 
-                mars.dateLivr = blRef.dateRecep
-                mars.obs &= vbCrLf & "Numéro réception L4: " & blRef.obs1 & vbCrLf & "Sous numéro réception L4: " & blRef.obs2
+                bonLivr.dateLivr = blRef.dateRecep
+                bonLivr.obs &= vbCrLf & "Numéro réception L4: " & blRef.obs1 & vbCrLf & "Sous numéro réception L4: " & blRef.obs2
                 ' Longer notes are cut to their first 299 characters.
-                If mars.obs.Length > 300 Then mars.obs = mars.obs.Substring(0, 299)
+                If bonLivr.obs.Length > 300 Then bonLivr.obs = bonLivr.obs.Substring(0, 299)
 
                 For Each opLine In blRef.opLines
                     ' Maps each affected LigneLivr to its units per received code. It is rebuilt
@@ -163,15 +163,15 @@ Module CRAPRO
                     Dim qtt_immob As Integer = CInt(opLine.Elements(nmImmobilisation).Descendants(nmImmobilise).Value)
                     Dim qttRecus = 0
 
-                    Dim mily As MS_LigneLivr = Nothing
+                    Dim msLigne As MS_LigneLivr = Nothing
                     Dim lgr As LigneLivr
 
                     idArt = CLng(opLine.Elements(nmCodeArticle).Value)
 
-                    If brTypeArr = TypeBonLivraison.Livraison Then
+                    If typeBon = TypeBonLivraison.Livraison Then
                         ' For deliveries the file code is matched on idArtCol.
-                        mily = mars.MS_LigneLivrs.FirstOrDefault(Function(libl) libl.idArtCol = idArt)
-                        If mily Is Nothing Then
+                        msLigne = bonLivr.MS_LigneLivrs.FirstOrDefault(Function(libl) libl.idArtCol = idArt)
+                        If msLigne Is Nothing Then
                             SolsysMessage.Show($"Le fichier contient un code livré ({idArt}) introuvable dans le bon de livraison N° {blNum} ({idBon}).", _
                                                "Le bon de livraison n'est PAS confirmé.", "les stocks sont probablement décalés", "Analyse CRAPRO")
                             logMessage.AddLineFormat(frmExtendedMessage.MessageLevel.ERR0, "Le fichier contient un code livré ({0}) introuvable dans le bon ({1}).", idArt, idBon)
@@ -181,26 +181,26 @@ Module CRAPRO
                             ' Skips the commit and the confirmed list for this note.
                             GoTo NEXT_BL
                         End If
-                        qttRecus = mily.quantite
+                        qttRecus = msLigne.quantite
 
                         ' A delivered code may be a parcel. Each component article is weighted by
                         ' its per-parcel quantity, and the parcel quantity drops by the shortfall
                         ' (10 expected, 8 received gives -2). A plain article is weighted by 1.
-                        Dim cos = (From c In MSDB.MS_Colis Where c.id = idArt).FirstOrDefault()
-                        If cos Is Nothing Then
+                        Dim colis = (From c In MSDB.MS_Colis Where c.id = idArt).FirstOrDefault()
+                        If colis Is Nothing Then
                             ' Hashtable.Add throws if FirstOrDefault finds no line (Nothing key)
                             ' or if an article repeats. The Catch below then ends the whole run.
-                            modifiedLines.Add(mars.LigneLivrs.FirstOrDefault(Function(libl) libl.idArt = idArt), 1)
+                            modifiedLines.Add(bonLivr.LigneLivrs.FirstOrDefault(Function(libl) libl.idArt = idArt), 1)
                         Else
                             Dim idArtCol As Long
-                            For Each cdet In cos.MS_ColisDetails
+                            For Each cdet In colis.MS_ColisDetails
                                 idArtCol = cdet.idArt
-                                modifiedLines.Add(mars.LigneLivrs.FirstOrDefault(Function(libl) libl.idArt = idArtCol), cdet.qtt)
+                                modifiedLines.Add(bonLivr.LigneLivrs.FirstOrDefault(Function(libl) libl.idArt = idArtCol), cdet.qtt)
                             Next
-                            cos.quantite -= (qttRecus - qtt)
+                            colis.quantite -= (qttRecus - qtt)
                         End If
                     Else
-                        lgr = mars.LigneLivrs.FirstOrDefault(Function(libl) libl.idArt = idArt)
+                        lgr = bonLivr.LigneLivrs.FirstOrDefault(Function(libl) libl.idArt = idArt)
                         If lgr Is Nothing Then
                             SolsysMessage.Show($"Le fichier contient un code envoyé ({idArt}) introuvable dans le bon de retour N° {blNum} ({idBon}).", _
                                                "Le bon de retour n'est PAS confirmé.", "les stocks sont probablement décalés", "Analyse CRAPRO")
@@ -222,7 +222,7 @@ Module CRAPRO
                     ' Only lines whose received count differs from the expected one change data.
                     If qttRecus <> qtt Then
                         logMessage.AddLineFormat(frmExtendedMessage.MessageLevel.ERR1, "  - Article {0}. Reçu: {1}, prévu: {2}", idArt, qtt, qttRecus)
-                        If mily IsNot Nothing Then mily.quantite = qtt
+                        If msLigne IsNot Nothing Then msLigne.quantite = qtt
 
                         For Each lgr In modifiedLines.Keys
                             Dim qttArt As Integer = CInt(modifiedLines(lgr))
@@ -244,10 +244,10 @@ Module CRAPRO
                                 logMessage.AddLineFormat("  - Article {0}: la stat achat associée est introuvable.", lgr.idArt)
                             End If
 
-                            If brTypeArr = TypeBonLivraison.Livraison Then
-                                MSDB.UpdateStockQteArt(mars.idMag, lgr.idArt, (qttRecus - qtt) * qttArt)
+                            If typeBon = TypeBonLivraison.Livraison Then
+                                MSDB.UpdateStockQteArt(bonLivr.idMag, lgr.idArt, (qttRecus - qtt) * qttArt)
                             Else
-                                MSDB.UpdateStockQteArt(mars.idMag, lgr.idArt, -(qttRecus - qtt) * qttArt)
+                                MSDB.UpdateStockQteArt(bonLivr.idMag, lgr.idArt, -(qttRecus - qtt) * qttArt)
                             End If
                         Next
                     End If
@@ -258,11 +258,11 @@ Module CRAPRO
                 ' The totals are negated, so a shortfall is logged as negative amount and quantity
                 ' and an excess as positive.
                 If totalQtt Then
-                    Solsys.slCommun.Utils.LogOperation(mars.idMag, $"L4 (CRAPRO): Fichier {My.Computer.FileSystem.GetName(msgFullFilename)}: " & _
-                                       $"Modification du bon de {strStatus} N° {blNum} ({mars.FournMag1.raison_sociale}) du {mars.dateLivr:dd/MM/yy}",
+                    Solsys.slCommun.Utils.LogOperation(bonLivr.idMag, $"L4 (CRAPRO): Fichier {My.Computer.FileSystem.GetName(msgFullFilename)}: " & _
+                                       $"Modification du bon de {strStatus} N° {blNum} ({bonLivr.FournMag1.raison_sociale}) du {bonLivr.dateLivr:dd/MM/yy}",
                                        -totalMtt, -totalQtt, 1, idBon, True, True)
                     logMessage.AddLineFormat("Modification du bon de {0} N° {1} ({2}) du {3:dd/MM/yy}: montant={4:c}, quantité={5}",
-                                             strStatus, blNum, mars.FournMag1.raison_sociale, mars.dateLivr, -totalMtt, -totalQtt)
+                                             strStatus, blNum, bonLivr.FournMag1.raison_sociale, bonLivr.dateLivr, -totalMtt, -totalQtt)
                 Else
                     logMessage.AddLine("Le bon n'a pas été modifié, il est entièrement livré", frmExtendedMessage.MessageLevel.MOVEMENT)
                 End If

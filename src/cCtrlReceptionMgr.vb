@@ -21,14 +21,14 @@ Public Class cCtrlReceptionMgr
     ''' parcel stock falls by the parcels shipped.
     ''' </summary>
     Friend Shared Sub AddQuantite(ByVal db As DetailDataContext, ByVal qtes As Dictionary(Of Long, Integer), ByVal code As Long, ByVal qte As Integer, ByVal appro As Boolean)
-        Dim cos As MS_Colis = If(appro, (From c In db.MS_Colis Where c.id = code).FirstOrDefault(), Nothing)
-        If cos Is Nothing Then
+        Dim colis As MS_Colis = If(appro, (From c In db.MS_Colis Where c.id = code).FirstOrDefault(), Nothing)
+        If colis Is Nothing Then
             qtes(code) = If(qtes.ContainsKey(code), qtes(code), 0) + qte
         Else
-            For Each cdet In cos.MS_ColisDetails
+            For Each cdet In colis.MS_ColisDetails
                 qtes(cdet.idArt) = If(qtes.ContainsKey(cdet.idArt), qtes(cdet.idArt), 0) + qte * cdet.qtt
             Next
-            cos.quantite -= qte
+            colis.quantite -= qte
         End If
     End Sub
 
