@@ -81,34 +81,29 @@ Public Class frmLivrColis
         Return MyBase.ShowDialog()
     End Function
 
-    ''' <summary>
-    ''' Rows are addressed through colisRowDef, but the captions below use literal row numbers (3 =
-    ''' qte, 4 = nbrColis, 5 = colis, 6 = reste). Reordering the enum means updating those literals
-    ''' too.
-    ''' </summary>
     Private Sub PrepareGrids()
         Dim blueStyle As CellStyle = fgColis.Styles("RO")
 
         fgColis.Rows(colisRowDef.idArt).Visible = False
         fgColis.Rows(colisRowDef.idTail).Visible = False
 
-        fgColis(0, 0) = "Taille"
+        fgColis(colisRowDef.nomTail, 0) = "Taille"
         fgColis.Rows(colisRowDef.nomTail).Height = 25
 
         fgColis.Rows(colisRowDef.qte).AllowEditing = False
         fgColis.Rows(colisRowDef.qte).Style = blueStyle
         fgColis.Rows(colisRowDef.qte).Height = 25
-        fgColis(3, 0) = "Quantité"
+        fgColis(colisRowDef.qte, 0) = "Quantité"
 
         fgColis.Rows(colisRowDef.nbrColis).Height = 25
-        fgColis(4, 0) = "Nombre de colis"
+        fgColis(colisRowDef.nbrColis, 0) = "Nombre de colis"
 
         fgColis.Rows(colisRowDef.reste).AllowEditing = False
         fgColis.Rows(colisRowDef.reste).Style = blueStyle
         fgColis.Rows(colisRowDef.reste).Height = 25
-        fgColis(6, 0) = "Reste"
+        fgColis(colisRowDef.reste, 0) = "Reste"
 
-        fgColis(5, 0) = "Contenu du colis"
+        fgColis(colisRowDef.colis, 0) = "Contenu du colis"
         fgColis.Rows(colisRowDef.colis).Height = 25
     End Sub
 
@@ -129,7 +124,7 @@ Public Class frmLivrColis
             r(BLColDef.qte) = ligne.quantite
             r(BLColDef.isColis) = False
         Next
-        fgBLColis.Sort(SortFlags.Ascending, 0)
+        fgBLColis.Sort(SortFlags.Ascending, BLColDef.id)
         fgBLColis.AutoSizeCols()
     End Sub
 
@@ -198,8 +193,8 @@ Public Class frmLivrColis
         Else
             ' For a package row in the BL grid, the qte column holds the number of packages, not
             ' an article quantity.
-            Dim grdRow As Integer = fgBLColis.FindRow(idColis.ToString, 1, 0, False, True, False)
-            qte = CInt(fgBLColis(grdRow, 1))
+            Dim grdRow As Integer = fgBLColis.FindRow(idColis.ToString, 1, BLColDef.id, False, True, False)
+            qte = CInt(fgBLColis(grdRow, BLColDef.qte))
         End If
 
         Dim lst = From art In db.MS_LivrArtModCouls Where _
@@ -225,7 +220,7 @@ Public Class frmLivrColis
                 If det Is Nothing Then
                     c(colisRowDef.colis) = 0
                 Else
-                    c(colisRowDef.colis) = dbColisList.Find(Function(c1) c1.idColis = Me.idColis And c1.idArt = idArt).qtt
+                    c(colisRowDef.colis) = det.qtt
                 End If
             End If
             c(colisRowDef.nbrColis) = qte
@@ -240,7 +235,7 @@ Public Class frmLivrColis
                 r(BLColDef.id) = idColis
                 r(BLColDef.qte) = 0
                 r(BLColDef.isColis) = True
-                fgBLColis.Sort(SortFlags.Ascending, 0)
+                fgBLColis.Sort(SortFlags.Ascending, BLColDef.id)
                 fgBLColis.AutoSizeCols()
                 ' The new negative id is written back into the group row. Returning to it then
                 ' takes the "Is < 0" branch and reuses the same package instead of creating
@@ -350,10 +345,10 @@ Public Class frmLivrColis
     End Sub
 
     Private Sub ChangeNbrArticleColis(ByVal id As Long, ByVal newValue As Integer)
-        ' FindRow searches column 0 from row 1 for a full match of the id as text. Article ids and
-        ' package ids share that column.
-        Dim grdRow As Integer = fgBLColis.FindRow(id.ToString, 1, 0, False, True, False)
-        fgBLColis(grdRow, 1) = newValue
+        ' FindRow searches the id column from row 1 for a full match of the id as text. Article ids
+        ' and package ids share that column.
+        Dim grdRow As Integer = fgBLColis.FindRow(id.ToString, 1, BLColDef.id, False, True, False)
+        fgBLColis(grdRow, BLColDef.qte) = newValue
     End Sub
 
     Dim idColis As Long = 0
@@ -398,7 +393,7 @@ Public Class frmLivrColis
 
     Private Function ValidateBLColis() As Boolean
         For i As Integer = 1 To fgBLColis.Rows.Count - 1
-            If CInt(fgBLColis(i, 1)) < 0 Then
+            If CInt(fgBLColis(i, BLColDef.qte)) < 0 Then
                 SolsysMessage.Show("Une des quantités du bon est négative.", "Vérifiez la composition de vos colis", "Préparation ANAPRO")
                 Return False
             End If
@@ -418,19 +413,15 @@ Public Class frmLivrColis
 
             'Create ColisDetail rows
             For downToIdCol = -1 To CInt(idDernierNouveauColis) Step -1
-                r = fgBLColis.FindRow(downToIdCol.ToString, 1, 0, False, True, False)
+                r = fgBLColis.FindRow(downToIdCol.ToString, 1, BLColDef.id, False, True, False)
 
                 ' A new package with a count of 0 is never created, and its in-memory details are
                 ' dropped.
-                If CInt(fgBLColis(r, 1)) = 0 Then Continue For
+                If CInt(fgBLColis(r, BLColDef.qte)) = 0 Then Continue For
 
                 'Create new ID
-                Try
-                    db.MS_CreateArticleBidon(idNouvelArticle)
-                Catch ex As Exception
-                    ' No id: the save stops and is rolled back below.
-                    Throw
-                End Try
+                ' No id: the save stops and is rolled back below.
+                db.MS_CreateArticleBidon(idNouvelArticle)
                 idArtGen = CLng(idNouvelArticle)
 
                 'Create colis
@@ -446,28 +437,28 @@ Public Class frmLivrColis
                     db.MS_ColisDetails.InsertOnSubmit(detNew)
                 Next
 
-                r = fgBLColis.FindRow(downToIdCol.ToString, 1, 0, False, True, False)
+                r = fgBLColis.FindRow(downToIdCol.ToString, 1, BLColDef.id, False, True, False)
                 ' The grid row now carries the generated id, so the delivery lines below reference
                 ' the real package.
-                fgBLColis(r, 0) = idArtGen
+                fgBLColis(r, BLColDef.id) = idArtGen
             Next
             ' Submitted before the second pass so that the lookup at the increment finds the
             ' packages just inserted.
             db.SubmitChanges()
 
             For rowNum As Integer = 1 To fgBLColis.Rows.Count - 1
-                qte = CInt(fgBLColis(rowNum, 1))
+                qte = CInt(fgBLColis(rowNum, BLColDef.qte))
                 ' Rows with quantity 0, whether full articles or unused packages, produce no
                 ' delivery line.
                 If qte = 0 Then Continue For
 
                 'Create ligneLivr
-                Dim idart As Long = CLng(fgBLColis(rowNum, 0))
+                Dim idart As Long = CLng(fgBLColis(rowNum, BLColDef.id))
                 Dim ligne As New MS_LigneLivr With {.idLivr = idBL, .idArtCol = idart, .quantite = qte}
                 db.MS_LigneLivrs.InsertOnSubmit(ligne)
 
                 'Increment bon livr quantity if colis
-                If CBool(fgBLColis(rowNum, 2)) Then
+                If CBool(fgBLColis(rowNum, BLColDef.isColis)) Then
                     Dim oldCol As MS_Colis = db.MS_Colis.FirstOrDefault(Function(c) c.id = idart)
                     ' A package's stored quantity grows by the number of packages announced.
                     oldCol.quantite += qte
