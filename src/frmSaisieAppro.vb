@@ -107,10 +107,10 @@ Public Class frmSaisieAppro
         ClearError()
         FillGridBon()
 
-        ' Starts at column 2 so that the key-0 total bucket is included. Store ids come from the
+        ' Starts at the totQtt column so that the key-0 total bucket is included. Store ids come from the
         ' hidden idMag row, so they must be distinct and non-zero, or Add throws on the duplicate
         ' key. This must run after FillGridBon, which adds the store columns and sets lastCol.
-        For i As Integer = 2 To lastCol
+        For i As Integer = colDefBon.totQtt To lastCol
             detailsBon.Add(fgLignesBon(rowDefBon.idMag, i), New SortedDictionary(Of Long, Integer))
         Next
 
@@ -123,16 +123,16 @@ Public Class frmSaisieAppro
         ' stay hidden.
         fgLignesBon.Rows.Count = 4
 
-        fgLignesBon.Rows(1).Visible = False
-        fgLignesBon.Rows(2).Visible = False
+        fgLignesBon.Rows(rowDefBon.idMag).Visible = False
+        fgLignesBon.Rows(rowDefBon.nomMag).Visible = False
 
         ' These are the isColis, idArt and totQtt columns; FillGridBon adds the store columns.
-        fgLignesBon.Cols.Count = 3
+        fgLignesBon.Cols.Count = colDefBon.firstMagCol
 
-        ' Column 2 gets store id 0 in the hidden idMag row. The detailsBon loop in ShowDialog
-        ' therefore creates a bucket under key 0, which CheckQtt and AddArticleToDetailBon use, as
-        ' colDefBon.isColis, for the all-stores total per article.
-        fgLignesBon(1, 2) = 0
+        ' The totQtt column gets store id 0 in the hidden idMag row. The detailsBon loop in
+        ' ShowDialog therefore creates a bucket under key 0, which CheckQtt and AddArticleToDetailBon
+        ' use for the all-stores total per article.
+        fgLignesBon(rowDefBon.idMag, colDefBon.totQtt) = 0
 
         Solsys.slCommun.Utils.SetGridVisualStyle(Me.fgLignesBon)
         Solsys.slCommun.Utils.SetGridVisualStyle(Me.fgColisList)
@@ -281,9 +281,9 @@ Public Class frmSaisieAppro
             ' For example, 4 per store with 3 stores gives a total of 12.
             fgLignesBon(newRowIdx, colDefBon.totQtt) = qLev * gMagSelector.SelectedElemCount
 
-            ' Column 0 records whether the code is a colis, which CheckQtt relies on to expand the
-            ' line.
-            Me.fgLignesBon(newRowIdx, 0) = currentColis IsNot Nothing
+            ' The isColis column records whether the code is a colis, which CheckQtt relies on to
+            ' expand the line.
+            Me.fgLignesBon(newRowIdx, colDefBon.isColis) = currentColis IsNot Nothing
 
             If currentColis Is Nothing Then
                 AddArticleToList(currentIdArt, 0)
@@ -317,8 +317,8 @@ Public Class frmSaisieAppro
 
     Private Sub AddCodeColisToBon()
 
-        ' Column 3 is the colis stock (colDefColis.stock), and a colis with none cannot be added.
-        If (CInt(fgColisList.Item(fgColisList.Row, 3)) = 0) Then
+        ' A colis with no stock cannot be added.
+        If (CInt(fgColisList.Item(fgColisList.Row, colDefColis.stock)) = 0) Then
             Beep()
             DisplayError("Stocks insuffisants")
             Return
@@ -398,7 +398,7 @@ Public Class frmSaisieAppro
 
         ' Vérifier les stocks disponible par rapport aux quantités commandées
 
-        For Each keyQtt As KeyValuePair(Of Long, Integer) In detailsBon(colDefBon.isColis)
+        For Each keyQtt As KeyValuePair(Of Long, Integer) In detailsBon(0)
             ' Key 0 of detailsBon holds the quantity summed over all stores, which is compared
             ' with the depot stock cached by AddArticleToList.
             If Not artInfoList.Keys.Contains(keyQtt.Key) Then
@@ -422,27 +422,26 @@ Public Class frmSaisieAppro
 
     End Function
 
-    Private Sub AddArticleToDetailBon(ByVal idArt As Long, ByVal coef As Integer, ByVal grow As Row)
+    Private Sub AddArticleToDetailBon(ByVal idArt As Long, ByVal coef As Integer, ByVal gridRow As Row)
         Dim qColis As Integer = 0
         Dim currentIdMag As Integer
-        ' Column 3 is the first store column and row 1 holds the hidden store id. For example,
-        ' coef 2 with store quantities 1 and 3 adds 2 and 6 to those stores and 8 to the key-0
+        ' The hidden idMag row holds each store column's id. For example, coef 2 with store quantities 1 and 3 adds 2 and 6 to those stores and 8 to the key-0
         ' total.
-        For i As Integer = 3 To lastCol
-            currentIdMag = fgLignesBon(1, i)
+        For i As Integer = colDefBon.firstMagCol To lastCol
+            currentIdMag = fgLignesBon(rowDefBon.idMag, i)
             If detailsBon(currentIdMag).Keys.Contains(idArt) Then
-                detailsBon(currentIdMag)(idArt) += CInt(grow(i)) * coef
+                detailsBon(currentIdMag)(idArt) += CInt(gridRow(i)) * coef
             Else
-                detailsBon(currentIdMag)(idArt) = CInt(grow(i)) * coef
+                detailsBon(currentIdMag)(idArt) = CInt(gridRow(i)) * coef
 
             End If
-            qColis += CInt(grow(i)) * coef
+            qColis += CInt(gridRow(i)) * coef
         Next
 
-        If detailsBon(colDefBon.isColis).Keys.Contains(idArt) Then
-            detailsBon(colDefBon.isColis)(idArt) += qColis
+        If detailsBon(0).Keys.Contains(idArt) Then
+            detailsBon(0)(idArt) += qColis
         Else
-            detailsBon(colDefBon.isColis)(idArt) = qColis
+            detailsBon(0)(idArt) = qColis
 
         End If
 
@@ -466,7 +465,7 @@ Public Class frmSaisieAppro
     ' enregistrement du bon
     '
     Private Sub SaveBon()
-        Dim mein_return As Boolean = True
+        Dim allSaved As Boolean = True
         Dim idMag As Integer
         Dim nbBon As Integer = 0
         Dim msgBC As New System.Text.StringBuilder
@@ -480,9 +479,9 @@ Public Class frmSaisieAppro
         ' below are written from it, so this call has to come first.
         If Not CheckQtt() Then Exit Sub
 
-        Dim eMgr As New frmStatus
+        Dim wndStatus As New frmStatus
 
-        eMgr.DisplayImage = frmStatus.StatusImageEnum.Wait
+        wndStatus.DisplayImage = frmStatus.StatusImageEnum.Wait
         Dim frmSCB As New frmSaisieCB
 
         Dim tempFile As String
@@ -503,7 +502,7 @@ Public Class frmSaisieAppro
                     ' is never shown.
                     If nbBon > 1 Then
                         .AutoValidation = True
-                        eMgr.Show(String.Format("Traitement de la commande {0} sur {1}", nbBon, gMagSelector.SelectedElemCount))
+                        wndStatus.Show(String.Format("Traitement de la commande {0} sur {1}", nbBon, gMagSelector.SelectedElemCount))
                     End If
 
                     .InitialTypeRetro = Me.UcModeRetrocession1.SelectedTypeRetro
@@ -539,7 +538,7 @@ Public Class frmSaisieAppro
                             Return
                         End If
                         msgBC.AppendLine("Le bon n'a pas pu être créé pour le magasin " & CStr(fgLignesBon(rowDefBon.nomMag, colIdx)))
-                        mein_return = False
+                        allSaved = False
                     Else
                         msgBC.AppendLine("Le bon N°" & .NumBon & " a été créé pour le magasin " & CStr(fgLignesBon(rowDefBon.nomMag, colIdx)))
 
@@ -548,17 +547,17 @@ Public Class frmSaisieAppro
                         strBc.AddElement(.NumBon)
 
                         Using DC As New DetailDataContext(gTxMgr.cx)
-                            For rowIDx As Integer = rowDefBon.firstDataRow To fgLignesBon.Rows.Count - 2
-                                If CInt(fgLignesBon(rowIDx, colIdx)) <> 0 Then
+                            For rowIdx As Integer = rowDefBon.firstDataRow To fgLignesBon.Rows.Count - 2
+                                If CInt(fgLignesBon(rowIdx, colIdx)) <> 0 Then
                                     ' Unlike the temp file, these lines keep the codes as entered
                                     ' in the grid, leaving colis codes unexpanded, with the
                                     ' quantity for this store only.
-                                    DC.MS_LigneComs.InsertOnSubmit(New MS_LigneCom With {.idArtCol = fgLignesBon(rowIDx, colDefBon.idArt), _
+                                    DC.MS_LigneComs.InsertOnSubmit(New MS_LigneCom With {.idArtCol = fgLignesBon(rowIdx, colDefBon.idArt), _
                                                                                          .idCom = frmSCB.IdBon, _
-                                                                                         .quantite = fgLignesBon(rowIDx, colIdx)})
+                                                                                         .quantite = fgLignesBon(rowIdx, colIdx)})
                                     ' Ordered: a new save after a later store's failure orders only the rest.
-                                    fgLignesBon(rowIDx, colDefBon.totQtt) = CInt(fgLignesBon(rowIDx, colDefBon.totQtt)) - CInt(fgLignesBon(rowIDx, colIdx))
-                                    fgLignesBon(rowIDx, colIdx) = 0
+                                    fgLignesBon(rowIdx, colDefBon.totQtt) = CInt(fgLignesBon(rowIdx, colDefBon.totQtt)) - CInt(fgLignesBon(rowIdx, colIdx))
+                                    fgLignesBon(rowIdx, colIdx) = 0
                                 End If
                             Next
                             DC.SubmitChanges()
@@ -591,7 +590,7 @@ Public Class frmSaisieAppro
             End If
         End Try
 
-        eMgr.Close()
+        wndStatus.Close()
 
         ' The XML export and the log entry are produced only if at least one bon was created.
         If (xmlBC.Length <> 0) Then
@@ -603,7 +602,7 @@ Public Class frmSaisieAppro
         End If
 
         SolsysMessage.Show(msgBC.ToString, "Génération CMDCLI")
-        If mein_return Then
+        If allSaved Then
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         End If
@@ -676,8 +675,8 @@ Public Class frmSaisieAppro
         row = fgLignesBon.MouseRow
         col = fgLignesBon.MouseCol
 
-        ' Row 0 shows store initials, and the full name comes from the hidden nomMag row.
-        If row = 0 And col >= colDefBon.firstMagCol Then
+        ' The initiales row shows store initials, and the full name comes from the hidden nomMag row.
+        If row = rowDefBon.initiales And col >= colDefBon.firstMagCol Then
             tTip.SetToolTip(fgLignesBon, fgLignesBon.Item(rowDefBon.nomMag, col))
         Else
             tTip.SetToolTip(fgLignesBon, "")
@@ -712,8 +711,8 @@ Public Class frmSaisieAppro
         If fgColisList.Row > 0 Then
             Try
                 ' The detail is reloaded only when the selected code changes.
-                If CLng(fgColisList(fgColisList.Row, 0)) <> idCurrentColisSel Then
-                    idCurrentColisSel = fgColisList(fgColisList.Row, 0)
+                If CLng(fgColisList(fgColisList.Row, colDefColis.code)) <> idCurrentColisSel Then
+                    idCurrentColisSel = fgColisList(fgColisList.Row, colDefColis.code)
                     DisplayColisInfo()
                 End If
 
@@ -768,8 +767,6 @@ Public Class frmSaisieAppro
                     And c.Model.nom.StartsWith(tbModel.Text)
             End If
         End If
-        ' Column order must match colDefColis, since other code reads these columns by index
-        ' (column 3 in AddCodeColisToBon).
         Dim linqResults = From resIni In initResults Select Code = resIni.id _
                     , Modèle = resIni.Model.nom _
                     , Couleur = resIni.couleur.nom _
@@ -781,11 +778,11 @@ Public Class frmSaisieAppro
         fgColisList.Rows.Count = 1
         For Each r In linqResults
             With fgColisList.Rows.Add
-                .Item(0) = r.Code
-                .Item(1) = r.Modèle
-                .Item(2) = r.Couleur
-                .Item(3) = r.Stock
-                .Item(4) = r.Immo
+                .Item(colDefColis.code) = r.Code
+                .Item(colDefColis.modele) = r.Modèle
+                .Item(colDefColis.couleur) = r.Couleur
+                .Item(colDefColis.stock) = r.Stock
+                .Item(colDefColis.immo) = r.Immo
             End With
         Next
         fgColisList.AutoSizeCols()
