@@ -409,7 +409,7 @@ Loop1:
         'frmCheckBci.Show devient tres rapidement lent au bout de 50 affichages ainsi que Grid.UpdateStyle sur frmStatus. 
 
         Dim fm As New Syvoza.slTools.frmStatus
-        Dim idMag As Integer
+        Dim idBon As Integer
         Dim row As Integer
         Dim bc As Commande
         Dim srcLine As LigneCom
@@ -432,15 +432,15 @@ Loop1:
                 ' entry; only a log line is written for them.
                 If Me.fgResult(rowDef.hasChanges, col) Then
 
-                    ' idMag holds the order id read from the hidden idBon row. MS_CopyBC copies
-                    ' that order, and the copy takes over its LstBons value under the new id.
-                    idMag = Me.fgResult(rowDef.idBon, col)
-                    newId = dc.MS_CopyBC(idMag)
+                    ' MS_CopyBC copies the order of the hidden idBon row, and the copy takes over
+                    ' its LstBons value under the new id.
+                    idBon = Me.fgResult(rowDef.idBon, col)
+                    newId = dc.MS_CopyBC(idBon)
                     LstNewBons.Add(newId)
-                    LstBons.Add(newId, LstBons(idMag))
-                    LstBons.Remove(idMag)
+                    LstBons.Add(newId, LstBons(idBon))
+                    LstBons.Remove(idBon)
                     bc = (From lbc In dc.Commandes Where lbc.id = newId).FirstOrDefault()
-                    bc.client = idMag
+                    bc.client = idBon
 
                     'le bcFourn1 mag doit être regéneré à partir du bcFournMag1 (fm.bcFournMag1Id) avec les quantités commandées par les magasins à la place de celui ci
                     'pas de mise à jour du stock, juste traitement du BCI/BCC/CMDCLI
@@ -451,9 +451,8 @@ Loop1:
                             ' Only rows that carry a style (missing or modified) are compared;
                             ' rows never styled keep the quantities the copy was made with.
                             If Not Me.fgResult.Rows(row).Style Is Nothing Then 'il y a eu un changement
-                                artId = Me.fgResult(row, 0)
-                                ' The line is looked up on the copy by the article id from column
-                                ' 0 (idArt).
+                                artId = Me.fgResult(row, coldef.idArt)
+                                ' The line is looked up on the copy by its article id.
                                 srcLine = bc.LigneComs.FirstOrDefault(Function(line) line.idArt = artId)
                                 If srcLine.quantiteRest <> CInt(Me.fgResult(row, col)) Then
                                     MessageLog.AppendFormat("   - Article {0}: Qte Vendue: {1},  Qte com:{2}", artId, srcLine.quantiteRest, CInt(Me.fgResult(row, col)))
@@ -577,9 +576,8 @@ Loop1:
         Dim r, c As Integer
         r = Me.fgResult.MouseRow
         c = Me.fgResult.MouseCol
-        ' Row 1 is rowDef.nomMag, the store header row; its tooltip shows the order details kept
-        ' in the column UserData.
-        If r = 1 And c >= coldef.firstMagCol Then
+        ' The store header row's tooltip shows the order details kept in the column UserData.
+        If r = rowDef.nomMag And c >= coldef.firstMagCol Then
             tTip.SetToolTip(Me.fgResult, Me.fgResult.Cols(c).UserData.ToString)
         Else
             tTip.SetToolTip(Me.fgResult, "")
@@ -621,8 +619,8 @@ Loop1:
         RepartAll()
     End Sub
     Friend Class HostedControl
-        ' el corresponde a un control incrusté dans la grille
-        ' (u otro control que deseamos mantener en sincronía con una celda)
+        ' un contrôle incrusté dans la grille
+        ' (ou tout autre contrôle que l'on veut garder synchronisé avec une cellule)
         Friend _flex As C1.Win.C1FlexGrid.C1FlexGrid
         Friend _ctl As Control
         Friend _row As C1.Win.C1FlexGrid.Row
