@@ -8,7 +8,7 @@ Public Class frmCatExtInfo
     Dim db As New DetailDataContext(gTxMgr.cx)
 
     Private Sub frmCatExtInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim go As Integer
+        Dim idCat As Integer
         SetIcon(My.Resources.LogoMS_16)
         Utils.SetGridVisualStyle(fgCat)
 
@@ -19,29 +19,29 @@ Public Class frmCatExtInfo
             ' Only the header row is kept. Category rows start at index 1.
             fgCat.Rows.Count = 1
             For Each c In qCat
-                Dim dl As C1.Win.C1FlexGrid.Row
+                Dim row As C1.Win.C1FlexGrid.Row
 
-                go = c.id
-                dl = fgCat.Rows.Add
+                idCat = c.id
+                row = fgCat.Rows.Add
 
-                dl("id") = go
-                dl("nom") = c.nom
-                catExt = (From ce In db.MS_Categories Where ce.idCat = go).FirstOrDefault
+                row("id") = idCat
+                row("nom") = c.nom
+                catExt = (From ce In db.MS_Categories Where ce.idCat = idCat).FirstOrDefault
                 If catExt Is Nothing Then
                     ' A zero record is saved at once for each category that lacks one, even if the
                     ' dialog is then cancelled, so ValidateData can rely on .First finding a row.
-                    catExt = New MS_Categorie With {.idCat = go, .poids = 0, .hauteur = 0, .largeur = 0, .longueur = 0}
+                    catExt = New MS_Categorie With {.idCat = idCat, .poids = 0, .hauteur = 0, .largeur = 0, .longueur = 0}
                     db.MS_Categories.InsertOnSubmit(catExt)
                     db.SubmitChanges()
-                    dl("poids") = 0
-                    dl("largeur") = 0
-                    dl("longueur") = 0
-                    dl("hauteur") = 0
+                    row("poids") = 0
+                    row("largeur") = 0
+                    row("longueur") = 0
+                    row("hauteur") = 0
                 Else
-                    dl("poids") = catExt.poids
-                    dl("largeur") = catExt.largeur
-                    dl("longueur") = catExt.longueur
-                    dl("hauteur") = catExt.hauteur
+                    row("poids") = catExt.poids
+                    row("largeur") = catExt.largeur
+                    row("longueur") = catExt.longueur
+                    row("hauteur") = catExt.hauteur
                 End If
             Next
 
@@ -99,9 +99,9 @@ Public Class frmCatExtInfo
     Private Sub fgCat_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgCat.AfterEdit
         If Not fgCat.Selection.IsSingleCell Then
             ' The edited value is copied into every cell of a multi-cell selection.
-            For c As Integer = fgCat.Selection.r1 To fgCat.Selection.r2
-                For i As Integer = fgCat.Selection.c1 To fgCat.Selection.c2
-                    fgCat(c, i) = fgCat(e.Row, e.Col)
+            For r As Integer = fgCat.Selection.r1 To fgCat.Selection.r2
+                For c As Integer = fgCat.Selection.c1 To fgCat.Selection.c2
+                    fgCat(r, c) = fgCat(e.Row, e.Col)
                 Next
             Next
 

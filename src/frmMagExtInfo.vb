@@ -6,6 +6,10 @@ Imports Syvoza.slConnect.defs
 Public Class frmMagExtInfo
     Inherits frmBaseDlg
 
+    ''' <summary>
+    ''' Shared by the load, the grid and the save. The MS_Mag objects held in hashExtInfo are
+    ''' tracked by this context, so SubmitChanges writes their edits.
+    ''' </summary>
     Dim db As New DetailDataContext(gTxMgr.cx)
     ''' <summary>
     ''' Keyed by store id. Every grid row's id must be a key here, or the unbound handlers throw on
@@ -14,10 +18,6 @@ Public Class frmMagExtInfo
     Dim hashExtInfo As New Dictionary(Of Integer, MS_Mag) ' Dictionnaire destinée à contenir les mags_ext_info
     Dim hasMagOptChange As Boolean
 
-    ''' <summary>
-    ''' Shared by the load, the grid and the save. The MS_Mag objects held in hashExtInfo are
-    ''' tracked by this context, so SubmitChanges writes their edits.
-    ''' </summary>
     Private Sub frmMagExtInfo_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         SetIcon(My.Resources.LogoMS_16)
 
