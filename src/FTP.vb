@@ -52,7 +52,7 @@ Module FTP
         Dim destFileName As String = destDir & "\" & fileName
         If My.Computer.FileSystem.FileExists(destFileName) Then
             ' Answering No leaves the local file untouched and returns False without downloading.
-            If SolsysMessage.Show("Le fichier " & destFileName & " existe déjà. Voulez-vous le remplacer ?", "Réception de fichiers", SolsysMessageBoxButtons.yesNo, MessageBoxIcon.Question) = DialogResult.No Then Return False
+            If SolsysMessage.Show("Le fichier " & destFileName & " existe déjà. Voulez-vous le remplacer ?", "Réception de fichiers", SolsysMessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then Return False
         End If
         Return sMFtp.Download("/OUT/" & fileName, destFileName, True)
     End Function

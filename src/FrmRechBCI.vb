@@ -85,7 +85,6 @@ Partial Public Class frmRechBCI
         If myForm.LstNewBons.Count <> 0 Then
           Try
             Using AffDal As New DetailDataContext(gTxMgr.cx)
-              ' The base must build the columns before column 0 can be hidden.
               For Each iCmd As Int32 In myForm.LstNewBons
                 AffDal.DeleteBC(iCmd)
               Next

@@ -52,7 +52,7 @@ Friend Module STKETA
                         idColis = CLng(prod.Elements(ReferenceName).Value)
                         ' Example: total 10, reserved 3, immobilised 2 gives 5 in stock.
                         Dim QttStock = CInt(prod.Elements(QuantiteTotaleName).Value) - CInt(prod.Elements(QuantiteReserveePreparationName).Value) - CInt(prod.Elements(QuantiteImmobiliseeName).Value)
-                        Dim Colis = db.MS_Colis.FirstOrDefault(Function(id) id.id = idColis)
+                        Dim Colis = db.MS_Colis.FirstOrDefault(Function(c) c.id = idColis)
                         ' A reference that matches no colis is written as an article id with
                         ' its quantity unchanged.
                         If Colis Is Nothing Then

@@ -54,7 +54,7 @@ Friend Module STKMVT
                     Dim Qtt = CInt(Entree.Elements(QuantiteMouvementeeName).Value)
                     idColis = CLng(Entree.Elements(ReferenceName).Value)
                     Dim Raison = GetRaison(Entree.Elements(CodeMouvementName).Value, Entree.Elements(MotifName).Value)
-                    Dim Colis = db.MS_Colis.FirstOrDefault(Function(id) id.id = idColis)
+                    Dim Colis = db.MS_Colis.FirstOrDefault(Function(c) c.id = idColis)
                     ' A reference with no matching colis is treated as an article id: its
                     ' quantity goes to the file unchanged and the database is not touched.
                     If Colis Is Nothing Then

@@ -47,14 +47,14 @@ Partial Public Class cAutoCMDCLI
         If frmCheckBCI.ShowDialog = Windows.Forms.DialogResult.OK Then
           Using dc As New DetailDataContext(gTxMgr.cx)
 
-            Dim idbc As Integer
+            Dim idMag As Integer
             Dim out As New System.Text.StringBuilder
-            ' Each key is passed to the generator and to stock reservation. Its value selects the
-            ' transport.
+            ' Each key is passed to the generator and to stock reservation. Its value, the store,
+            ' selects the transport.
             For Each key In frmCheckBCI.LstBons.Keys
-              idbc = frmCheckBCI.LstBons(key)
+              idMag = frmCheckBCI.LstBons(key)
 
-              out.AppendLine(cXMLGen.GenCMDCLI(key, transportMgr.idTransport(idbc), False))
+              out.AppendLine(cXMLGen.GenCMDCLI(key, transportMgr.idTransport(idMag), False))
               dc.MS_CreaStockCom(key)
             Next
 

@@ -58,9 +58,9 @@ Public Class cTransportMgr
                 Dim req = dt.MS_Mags.Where(Function(mag) mag.idMag = idMag).FirstOrDefault
                 Dim _idTransport = req.idTransport
                 If Not _idTransport.HasValue Then
-                    Dim msg = New cTools.GlobalExceptionHandler()
-                    msg.OnThreadException(New System.Threading.ThreadExceptionEventArgs(New cTools.SyvozaException("Transporteur non défini pour le magasin " & idMag, Nothing)))
-                    msg = Nothing
+                    Dim exHandler = New cTools.GlobalExceptionHandler()
+                    exHandler.OnThreadException(New System.Threading.ThreadExceptionEventArgs(New cTools.SyvozaException("Transporteur non défini pour le magasin " & idMag, Nothing)))
+                    exHandler = Nothing
                     idTransport = -1
                 Else
                     idTransport = _idTransport
@@ -75,7 +75,7 @@ Public Class cTransportMgr
     ''' The ByRef arguments return the entered name and contract. Returns -1 on cancel, duplicate
     ''' name or save failure.
     ''' </summary>
-    Public Function Addtransport(ByRef transporteur As String, ByRef contrat As String) As Integer
+    Public Function AddTransport(ByRef transporteur As String, ByRef contrat As String) As Integer
         transporteur = cTools.GetInput("Nom du transporteur", 50)
         If transporteur Is Nothing Then Return -1
         ' Rejecting duplicates keeps the name key of _contrat unique.
@@ -98,9 +98,9 @@ Public Class cTransportMgr
                 Return _transporteur.id
             End Using
         Catch ex As Exception
-            Dim msg = New cTools.GlobalExceptionHandler()
-            msg.OnThreadException(New System.Threading.ThreadExceptionEventArgs(New cTools.SyvozaException("Erreur de saisie du transporteur.", ex)))
-            msg = Nothing
+            Dim exHandler = New cTools.GlobalExceptionHandler()
+            exHandler.OnThreadException(New System.Threading.ThreadExceptionEventArgs(New cTools.SyvozaException("Erreur de saisie du transporteur.", ex)))
+            exHandler = Nothing
             Return -1
         End Try
     End Function
@@ -124,9 +124,9 @@ Public Class cTransportMgr
                 Return True
             End Using
         Catch ex As Exception
-            Dim msg = New cTools.GlobalExceptionHandler()
-            msg.OnThreadException(New System.Threading.ThreadExceptionEventArgs(New cTools.SyvozaException("Erreur de saisie du transporteur.", ex)))
-            msg = Nothing
+            Dim exHandler = New cTools.GlobalExceptionHandler()
+            exHandler.OnThreadException(New System.Threading.ThreadExceptionEventArgs(New cTools.SyvozaException("Erreur de saisie du transporteur.", ex)))
+            exHandler = Nothing
             Return False
         End Try
     End Function

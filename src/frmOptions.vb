@@ -33,7 +33,7 @@ Public Class frmOptions
 
     Private Sub btAddTransport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAddTransport.Click
         Dim transporteur As String = Nothing, contrat As String = Nothing
-        If def.transportMgr.Addtransport(transporteur, contrat) <> -1 Then FillTransports()
+        If def.transportMgr.AddTransport(transporteur, contrat) <> -1 Then FillTransports()
     End Sub
 
     Private Sub btDeleteTransport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDeleteTransport.Click

@@ -76,30 +76,30 @@ Public Class frmWebRetours
 
     Private Sub SaveData()
         Dim db As New Detail.DetailDataContext(gTxMgr.cx)
-        Dim g As New Syvoza.DataInterface.cSales(gDBConfigMgr.cxString, My.Settings.idWebMag, gGlobalOptions.IdDepot)
+        Dim wMagSales As New Syvoza.DataInterface.cSales(gDBConfigMgr.cxString, My.Settings.idWebMag, gGlobalOptions.IdDepot)
         ' Row 0 is the header, so data rows start at 1.
         For r = 1 To fgRetoursList.Rows.Count - 1
-            Dim jr = fgRetoursList.Rows(r)
+            Dim row = fgRetoursList.Rows(r)
             ' vérifie si des lignes ont été changés
-            If (CBool(jr.Item(5)) <> CBool(jr.Item(7))) Then
+            If (CBool(row.Item(5)) <> CBool(row.Item(7))) Then
                 ' la ligne a changé
                 ' row.Item(5) contient le nouvel état des cases à cocher
                 ' row.Item(7) ancienne valeur
                 Dim rtr = (From ret As Detail.MS_RetourWeb _
                            In db.MS_RetourWebs _
-                           Where ret.id = CInt(jr.Item(6))).FirstOrDefault
+                           Where ret.id = CInt(row.Item(6))).FirstOrDefault
                 If Not rtr Is Nothing Then
-                    rtr.rembourse = jr.Item(5)
+                    rtr.rembourse = row.Item(5)
                     db.SubmitChanges()
                     ' The payment changes only for a return found, once its refund flag is saved.
-                    If jr.Item(5) Then
-                        g.ChangeSalePayment(jr.Item(10), jr.Item(8), jr.Item(9))
+                    If row.Item(5) Then
+                        wMagSales.ChangeSalePayment(row.Item(10), row.Item(8), row.Item(9))
                     End If
                 End If
             End If
         Next
         db.SubmitChanges()
-        g = Nothing
+        wMagSales = Nothing
         db.Dispose()
     End Sub
 

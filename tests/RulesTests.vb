@@ -64,14 +64,14 @@ Public Class RulesTests
         Dim name As String = Nothing, contrat As String = Nothing
         TestAnswers.Answers.Enqueue("T9566")
         TestAnswers.Answers.Enqueue("C9566")
-        Dim id = mgr.Addtransport(name, contrat)
+        Dim id = mgr.AddTransport(name, contrat)
         Assert.True(id > 0)
         Assert.Equal("C9566", Exec($"SELECT contrat FROM MS_Transport WHERE id = {id}"))
 
         ' Same name again: refused before the contract is asked.
         TestAnswers.Answers.Enqueue("T9566")
         TestAnswers.Answers.Enqueue("C9566b")
-        Assert.Equal(-1, mgr.Addtransport(name, contrat))
+        Assert.Equal(-1, mgr.AddTransport(name, contrat))
         Assert.Equal(1, TestAnswers.Answers.Count)
         TestAnswers.Answers.Clear()
         Assert.Equal(1, CInt(Exec("SELECT COUNT(*) FROM MS_Transport WHERE transporteur = 'T9566'")))
