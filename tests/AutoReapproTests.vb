@@ -1,4 +1,4 @@
-' J12 / J23: automatic restock (frmDetail.ForceReapAuto and the timer's tick): CreateBCI's orders of
+' Automatic restock (frmDetail.ForceReapAuto and the timer's tick): CreateBCI's orders of
 ' the sales of the automatic stores, frmCheckBCI's share-out, the zipped CMDCLI sent by FTP.
 Imports Solsys.slTools
 Imports Solsys.slCommun

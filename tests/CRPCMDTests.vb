@@ -1,4 +1,4 @@
-' J11 / J9: the warehouse's CRPCMD report confirms the internal and restock orders sent in CMDCLI
+' The warehouse's CRPCMD report confirms the internal and restock orders sent in CMDCLI
 ' (CRPCMD.Read, Read_Appro, cCtrlReceptionMgr), on orders made as PrepareCMDCLI(_Appro) makes them.
 Imports Solsys.slTools
 Imports Solsys.slCommun

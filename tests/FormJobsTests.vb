@@ -1,5 +1,5 @@
 ' The form jobs as the host runs them (frmDetail's Shared Subs, each dialog driven from the message
-' loop of its ShowDialog): J2, J3, J6, J8, J10, J13, J20, J21, J22, and the rules they rest on.
+' loop of its ShowDialog), and the rules they rest on.
 ' Ids 9750-9799 / 97500-97999 (9700-9749 and 97000-97499 are used by AutoReapproTests and GridTests).
 Imports System.IO.Compression
 Imports C1.Win.C1FlexGrid

@@ -1,6 +1,6 @@
-' The message and FTP jobs run through the module's own code on data the tests make: report (J4),
-' REFART (J14), STKETA (J15), STKMVT (J16), sending (J17) and receiving (J18) by FTP.
-' Ids 9500-9599 / 95000-95999. frmDetail does not compile yet: J0 is not tested here.
+' The message and FTP jobs run through the module's own code on data the tests make: Rapports,
+' REFART, STKETA, STKMVT, sending and receiving by FTP.
+' Ids 9500-9599 / 95000-95999.
 Imports System.IO.Compression
 Imports Solsys.slTools
 Imports Solsys.slCommun

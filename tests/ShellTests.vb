@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 Public Class ShellTests
-    ''' <summary>J0: the host's start gives every entry a Shared Sub of frmDetail and defaults the data folder.</summary>
+    ''' <summary>The host's start gives every entry a Shared Sub of frmDetail and defaults the data folder.</summary>
     <Fact>
     Sub MenuEntriesNameSharedSubsAndDataDirectoryIsDefaulted()
         StartHost()
