@@ -107,9 +107,10 @@ Public Class frmSaisieAppro
         ClearError()
         FillGridBon()
 
-        ' Starts at the totQtt column so that the key-0 total bucket is included. Store ids come from the
-        ' hidden idMag row, so they must be distinct and non-zero, or Add throws on the duplicate
-        ' key. This must run after FillGridBon, which adds the store columns and sets lastCol.
+        ' Starts at the totQtt column so that the key-0 total bucket is included. Store ids come
+        ' from the hidden idMag row, so they must be distinct and non-zero, or Add throws on the
+        ' duplicate key. This must run after FillGridBon, which adds the store columns and sets
+        ' lastCol.
         For i As Integer = colDefBon.totQtt To lastCol
             detailsBon.Add(fgLignesBon(rowDefBon.idMag, i), New SortedDictionary(Of Long, Integer))
         Next
@@ -425,8 +426,8 @@ Public Class frmSaisieAppro
     Private Sub AddArticleToDetailBon(ByVal idArt As Long, ByVal coef As Integer, ByVal gridRow As Row)
         Dim qColis As Integer = 0
         Dim currentIdMag As Integer
-        ' The hidden idMag row holds each store column's id. For example, coef 2 with store quantities 1 and 3 adds 2 and 6 to those stores and 8 to the key-0
-        ' total.
+        ' The hidden idMag row holds each store column's id. For example, coef 2 with store
+        ' quantities 1 and 3 adds 2 and 6 to those stores and 8 to the key-0 total.
         For i As Integer = colDefBon.firstMagCol To lastCol
             currentIdMag = fgLignesBon(rowDefBon.idMag, i)
             If detailsBon(currentIdMag).Keys.Contains(idArt) Then
